@@ -139,6 +139,8 @@ namespace ChilkatZip2Lib
 		/// The DispIds in this interface are not contiguous; they must match the component's
 		/// numbering, so gaps are kept rather than renumbered.
 		/// </summary>
+		[DispId(1)]
+		string FileName { [DispId(1), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [DispId(1), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
 		[DispId(8), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 		[return: MarshalAs(UnmanagedType.Struct)]
 		object Inflate();
@@ -185,6 +187,126 @@ namespace ChilkatZip2Lib
 		ChilkatZipEntry2 NextEntry();
 		[DispId(27), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
 		void SaveLastError([In, MarshalAs(UnmanagedType.BStr)] string filename);
+	}
+
+	/// <summary>
+	/// ChilkatZipEntry2 (coclass interface). The GUIDs and DispIds that this file did not already
+	/// give (ChilkatZipEntry2Class, IChilkatZip2, ChilkatZip2Class, FileName) are made up here.
+	/// </summary>
+	[ComImport, Guid("8DD9B882-0041-449D-A0BD-77A87119AD90"), CoClass(typeof(ChilkatZipEntry2Class))]
+	public interface ChilkatZipEntry2 : IChilkatZipEntry2
+	{
+	}
+
+	[ComImport, Guid("CDA598FB-725B-4299-84F8-ACCB81EE1ECB"), ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FCanCreate)]
+	public class ChilkatZipEntry2Class : IChilkatZipEntry2, ChilkatZipEntry2
+	{
+		[DispId(1)]
+		public virtual extern string FileName { [DispId(1), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; [DispId(1), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In, MarshalAs(UnmanagedType.BStr)] set; }
+		[DispId(8), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+		[return: MarshalAs(UnmanagedType.Struct)]
+		public virtual extern object Inflate();
+		[DispId(9), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+		[return: MarshalAs(UnmanagedType.BStr)]
+		public virtual extern string InflateToString([In] int addCR);
+		[DispId(16), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+		public virtual extern void ReplaceData([In, MarshalAs(UnmanagedType.Struct)] object data);
+		[DispId(17), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+		public virtual extern void AppendData([In, MarshalAs(UnmanagedType.Struct)] object data);
+		[DispId(18), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+		[return: MarshalAs(UnmanagedType.Struct)]
+		public virtual extern object Copy();
+		[DispId(19), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+		[return: MarshalAs(UnmanagedType.BStr)]
+		public virtual extern string CopyToBase64();
+		[DispId(21), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+		public virtual extern int Extract([In, MarshalAs(UnmanagedType.BStr)] string dirPath);
+		[DispId(22), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+		[return: MarshalAs(UnmanagedType.BStr)]
+		public virtual extern string CopyToHex();
+		[DispId(23), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+		public virtual extern int ExtractInto([In, MarshalAs(UnmanagedType.BStr)] string dirPath);
+		[DispId(24), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+		[return: MarshalAs(UnmanagedType.BStr)]
+		public virtual extern string InflateToString2();
+		[DispId(25), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+		[return: MarshalAs(UnmanagedType.BStr)]
+		public virtual extern string InflateToString3([In, MarshalAs(UnmanagedType.BStr)] string srcCharset);
+		[DispId(26), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+		[return: MarshalAs(UnmanagedType.Interface)]
+		public virtual extern ChilkatZipEntry2 NextEntry();
+		[DispId(27), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+		public virtual extern void SaveLastError([In, MarshalAs(UnmanagedType.BStr)] string filename);
+	}
+
+	/// <summary>
+	/// IChilkatZip2
+	/// </summary>
+	[ComImport, Guid("1CDDF24A-176F-4CAF-B92E-33D970618358"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FDispatchable)]
+	public interface IChilkatZip2
+	{
+		[DispId(1)]
+		int NumEntries { [DispId(1), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+		[DispId(2)]
+		string LastErrorText { [DispId(2), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+		[DispId(3)]
+		int ExeNoInterface { [DispId(3), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [DispId(3), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+		[DispId(4)]
+		int AutoTemp { [DispId(4), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [DispId(4), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+		[DispId(5), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+		int UnlockComponent([In, MarshalAs(UnmanagedType.BStr)] string unlockCode);
+		[DispId(6), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+		int NewZip([In, MarshalAs(UnmanagedType.BStr)] string zipFilename);
+		[DispId(7), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+		int AppendOneFileOrDir([In, MarshalAs(UnmanagedType.BStr)] string fileOrDirName, [In] int saveExtraPath);
+		[DispId(8), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+		int WriteZip();
+		[DispId(9), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+		int OpenZip([In, MarshalAs(UnmanagedType.BStr)] string zipFilename);
+		[DispId(10), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+		[return: MarshalAs(UnmanagedType.Interface)]
+		ChilkatZipEntry2 FirstMatchingEntry([In, MarshalAs(UnmanagedType.BStr)] string pattern);
+		[DispId(11), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+		[return: MarshalAs(UnmanagedType.Interface)]
+		ChilkatZipEntry2 GetEntryByIndex([In] int index);
+		[DispId(12), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+		int Unzip([In, MarshalAs(UnmanagedType.BStr)] string dirPath);
+	}
+
+	[ComImport, Guid("1CDDF24A-176F-4CAF-B92E-33D970618358"), CoClass(typeof(ChilkatZip2Class))]
+	public interface ChilkatZip2 : IChilkatZip2
+	{
+	}
+
+	[ComImport, Guid("B023D02E-E248-4A5B-ADE8-2059BDBBCFD9"), ClassInterface(ClassInterfaceType.None), ComSourceInterfaces("ChilkatZip2Lib._IChilkatZip2Events\0\0"), TypeLibType(TypeLibTypeFlags.FCanCreate)]
+	public class ChilkatZip2Class : IChilkatZip2, ChilkatZip2
+	{
+		[DispId(1)]
+		public virtual extern int NumEntries { [DispId(1), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; }
+		[DispId(2)]
+		public virtual extern string LastErrorText { [DispId(2), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+		[DispId(3)]
+		public virtual extern int ExeNoInterface { [DispId(3), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [DispId(3), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+		[DispId(4)]
+		public virtual extern int AutoTemp { [DispId(4), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] get; [DispId(4), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)] [param: In] set; }
+		[DispId(5), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+		public virtual extern int UnlockComponent([In, MarshalAs(UnmanagedType.BStr)] string unlockCode);
+		[DispId(6), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+		public virtual extern int NewZip([In, MarshalAs(UnmanagedType.BStr)] string zipFilename);
+		[DispId(7), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+		public virtual extern int AppendOneFileOrDir([In, MarshalAs(UnmanagedType.BStr)] string fileOrDirName, [In] int saveExtraPath);
+		[DispId(8), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+		public virtual extern int WriteZip();
+		[DispId(9), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+		public virtual extern int OpenZip([In, MarshalAs(UnmanagedType.BStr)] string zipFilename);
+		[DispId(10), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+		[return: MarshalAs(UnmanagedType.Interface)]
+		public virtual extern ChilkatZipEntry2 FirstMatchingEntry([In, MarshalAs(UnmanagedType.BStr)] string pattern);
+		[DispId(11), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+		[return: MarshalAs(UnmanagedType.Interface)]
+		public virtual extern ChilkatZipEntry2 GetEntryByIndex([In] int index);
+		[DispId(12), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+		public virtual extern int Unzip([In, MarshalAs(UnmanagedType.BStr)] string dirPath);
 	}
 
 	/// <summary>

@@ -92,6 +92,24 @@ namespace FTEN3Lib
     [ComImport, Guid("2DE1C7F5-BDD8-4415-B59C-0F0D714EC84B"), InterfaceType(((short)(2))), TypeLibType(((short)(4096)))]
     public interface _DFTEN3
     {
+        [DispId(1)]
+        string quellPfad { [DispId(1)] get; [DispId(1)] set; }
+        
+        [DispId(2)]
+        string zielPfad { [DispId(2)] get; [DispId(2)] set; }
+        
+        [DispId(3)]
+        string appPfad { [DispId(3)] get; [DispId(3)] set; }
+        
+        [DispId(4)]
+        int random1 { [DispId(4)] get; [DispId(4)] set; }
+        
+        [DispId(5)]
+        int random2 { [DispId(5)] get; [DispId(5)] set; }
+        
+        [DispId(6)]
+        int retVal { [DispId(6)] get; [DispId(6)] set; }
+        
         /// <summary>
         /// DispId -552 is the standard about-box dispatch identifier.
         /// </summary>
@@ -115,6 +133,23 @@ namespace FTEN3Lib
     [ClassInterface(((short)(0))), ComSourceInterfaces("FTEN3Lib._DFTEN3Events\0\0"), Guid("60AD1495-2F13-4E20-92EE-A70D0E764F54"), TypeLibType(((short)(34))), ComImport]
     public class FTEN3Class : _DFTEN3, FTEN3, _DFTEN3Events_Event
     {
+        [DispId(1)]
+        public virtual extern string quellPfad { [DispId(1), MethodImpl(MethodImplOptions.InternalCall)] get; [DispId(1), MethodImpl(MethodImplOptions.InternalCall)] set; }
+        
+        [DispId(2)]
+        public virtual extern string zielPfad { [DispId(2), MethodImpl(MethodImplOptions.InternalCall)] get; [DispId(2), MethodImpl(MethodImplOptions.InternalCall)] set; }
+        
+        [DispId(3)]
+        public virtual extern string appPfad { [DispId(3), MethodImpl(MethodImplOptions.InternalCall)] get; [DispId(3), MethodImpl(MethodImplOptions.InternalCall)] set; }
+        
+        [DispId(4)]
+        public virtual extern int random1 { [DispId(4), MethodImpl(MethodImplOptions.InternalCall)] get; [DispId(4), MethodImpl(MethodImplOptions.InternalCall)] set; }
+        
+        [DispId(5)]
+        public virtual extern int random2 { [DispId(5), MethodImpl(MethodImplOptions.InternalCall)] get; [DispId(5), MethodImpl(MethodImplOptions.InternalCall)] set; }
+        
+        [DispId(6)]
+        public virtual extern int retVal { [DispId(6), MethodImpl(MethodImplOptions.InternalCall)] get; [DispId(6), MethodImpl(MethodImplOptions.InternalCall)] set; }
         
         [DispId(-552)]
         [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall)]
@@ -134,5 +169,24 @@ namespace FTEN3Lib
 
         [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall), DispId(9)]
         public virtual extern void dec(int parameter);
+    }
+
+    [ComImport, Guid("2DE1C7F5-BDD8-4415-B59C-0F0D714EC84B"), CoClass(typeof(FTEN3Class))]
+    public interface FTEN3 : _DFTEN3, _DFTEN3Events_Event
+    {
+    }
+
+    /// <summary>
+    /// The control's outgoing dispatch interface; its Guid is the one Init asks the connection-point
+    /// container for. It declares no events.
+    /// </summary>
+    [ComImport, Guid("73D8F9AB-2BF2-4E04-95AF-C52E300739D9"), InterfaceType(((short)(2))), TypeLibType(((short)(4112)))]
+    public interface _DFTEN3Events
+    {
+    }
+
+    [ComEventInterface(typeof(_DFTEN3Events), typeof(_DFTEN3Events_EventProvider)), ComVisible(false), TypeLibType(((short)(16)))]
+    public interface _DFTEN3Events_Event
+    {
     }
 }

@@ -52,5 +52,21 @@ namespace ASCengineVC26Lib {
             Finalize();
             GC.SuppressFinalize(this);
         }
+
+        /// <summary>
+        /// Ends every sink's connection by its cookie and releases the connection point; nothing
+        /// to do where Init never ran.
+        /// </summary>
+        public void Finalize() {
+            if (m_ConnectionPoint == null) {
+                return;
+            }
+            foreach (_DASCengineVC26Events_SinkHelper sinkHelper in m_aEventSinkHelpers) {
+                m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
+            }
+            m_aEventSinkHelpers.Clear();
+            Marshal.ReleaseComObject(m_ConnectionPoint);
+            m_ConnectionPoint = null;
+        }
     }
 }

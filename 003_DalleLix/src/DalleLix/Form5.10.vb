@@ -128,7 +128,7 @@ otherBla:
         translator.BringToFront()
         ' Channel 6 is closed first in case it is still open.
         FileClose(6)
-        FileOpen(6, Application.StartupPath & "\translations manual.txt", OpenMode.Input)
+        FileOpen(6, Application.StartupPath & "\obralio\translations manual.txt", OpenMode.Input)
         ' The ger and usa controls stay visible only when Sprache contains "us" or "en".
         If (InStr(Sprache.ToLower, "us") = 0) And (InStr(Sprache.ToLower, "en") = 0) Then
             translator.ger.Visible = False

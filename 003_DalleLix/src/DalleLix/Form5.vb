@@ -39,6 +39,43 @@ Partial Public Class Form5
         System.Windows.Forms.Application.Run(New Form5())
     End Sub
 
+    Private Sub Form5_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Dim marker As String
+        MKuserFolder()
+        read_translations_prg()
+        CultureInHtm6Hta6 = holeSForPCcultureAsVal("nothing")
+        ausgabe3 = "For a further use, DalleLix needs to be activated. However, without activation you are still able to decode your previously encoded DalleLixs. "
+        ausgabe4 = "Your individual Installation Code is as follows:"
+        ausgabe5 = "Once received, enter your Activation Key here to enable the full version of DalleLix:"
+        ausgabe6 = "Activation Key entry"
+        html = 255
+        Randomize()
+        seed1 = 4323
+        seed2 = 3434
+        rr = 343423
+        rndFromDisc()
+        demoOrFullversion()
+        For Each marker In New String() {"\about.txt", "\rndlicreg.txt", "\m.txt"}
+            FileOpen(14, Application_UserAppDataPath() & marker, OpenMode.Output)
+            Print(14, "inactive")
+            FileClose(14)
+        Next
+        FileOpen(13, Application_UserAppDataPath() & "\z.txt", OpenMode.Input)
+        Input(13, lizens)
+        FileClose(13)
+        If Trim(lizens) = "nicht ok" Then EnterRndLicenseReg(0) Else DidUknow()
+        readFont()
+        FileOpen(14, Application_UserAppDataPath() & "\check.txt", OpenMode.Input)
+        marker = LineInput(14)
+        FileClose(14)
+        saveafterdecoding.Checked = (Mid(marker, 1, 1) = "T")
+        saveafterenc.Checked = (Mid(marker, 2, 1) = "T")
+        loadDefaultKey()
+        Me.Text = trans(128)
+        html = 0
+        commandLineParser()
+    End Sub
+
 #Region "Windows Form Designer generated code "
 	Public Sub New()
 		MyBase.New()

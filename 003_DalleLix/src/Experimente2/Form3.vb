@@ -1,5 +1,6 @@
 Namespace Experimente2
 Public Class Form3
+    Public key As String
 
     Public Sub New()
         MyBase.New()
