@@ -1,20 +1,14 @@
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
-' A fresh install for each test: a copy of the built program folder, this test assembly beside it,
-' and a fresh home folder. Scenarios run inside a new process started from that copy (see Driver).
+' A fresh install for each test: a copy of the built program folder, with this test assembly beside
+' it, and a fresh home folder. Scenarios run inside a new process started from that copy (see Driver).
 Public Class Install
     Public ReadOnly Folder As String = NewFolder("prog")
     Public ReadOnly Home As String = NewFolder("home")
 
+    ' The test folder holds the built program (DalleLix.exe, Stubs.dll and the data beside them).
     Public Sub New()
-        Dim built As String = GetType(Install).Assembly.GetCustomAttributes(GetType(Reflection.AssemblyMetadataAttribute), False).
-            Cast(Of Reflection.AssemblyMetadataAttribute)().First(Function(a) a.Key = "ProgramFolder").Value
-        CopyTree(built, Folder)
-        Dim tests = New Uri(GetType(Install).Assembly.CodeBase).LocalPath
-        For Each f In Directory.GetFiles(Path.GetDirectoryName(tests), "*.dll")
-            If Not File.Exists(Path.Combine(Folder, Path.GetFileName(f))) Then File.Copy(f, Path.Combine(Folder, Path.GetFileName(f)))
-        Next
-        File.Copy(tests, Path.Combine(Folder, "Tests.exe"))
+        CopyTree(Path.GetDirectoryName(New Uri(GetType(Install).Assembly.CodeBase).LocalPath), Folder)
     End Sub
 
     Public Shared Function NewFolder(name As String) As String

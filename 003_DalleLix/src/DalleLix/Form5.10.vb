@@ -83,7 +83,7 @@ letmego:
     Private Sub toinputbox_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles toinputbox.Click
         Dim iData As IDataObject = Clipboard.GetDataObject()
         ' Only text is pasted; otherwise the box keeps its content, but the title still changes.
-        If iData.GetDataPresent(DataFormats.Text) Then
+        If iData IsNot Nothing AndAlso iData.GetDataPresent(DataFormats.Text) Then
             Textzwei.Text = CType(iData.GetData(DataFormats.Text, True), String)
         End If
         Me.Text = trans(184)
@@ -208,7 +208,7 @@ makeACopy:
                 Chr(0) & Chr(0)
         AxFTEN31.zielPfad = verzeichnis & Chr(0) & Chr(0)
         AxFTEN31.random1 = 0
-        AxFTEN31.appPfad = Application_UserAppDataPath() & Chr(0) & Chr(0)
+        AxFTEN31.appPfad = Application.UserAppDataPath & Chr(0) & Chr(0)
         AxFTEN31.shredd()
         ' The success message appears only if the component returned 0 and cmdEDS is 0.
         If AxFTEN31.retVal = 0 And cmdEDS = 0 Then
@@ -216,9 +216,9 @@ makeACopy:
                     MsgBoxStyle.ApplicationModal, "DalleLix")
         End If
         ' Helper files are deleted whether or not shredding succeeded.
-        killer(Application_UserAppDataPath() & "\SF-v618-p_a_s_s_p_h_r_a_s_e.txt")
-        killer(Application_UserAppDataPath() & "\SF-v618-f_o_l_d_e_r.txt")
-        killer(Application_UserAppDataPath() & "\SF-v618-f_i_l_e.txt")
+        killer(Application.UserAppDataPath & "\SF-v618-p_a_s_s_p_h_r_a_s_e.txt")
+        killer(Application.UserAppDataPath & "\SF-v618-f_o_l_d_e_r.txt")
+        killer(Application.UserAppDataPath & "\SF-v618-f_i_l_e.txt")
         clearDir()
         GoTo glasklar
 derSpecialFolder:

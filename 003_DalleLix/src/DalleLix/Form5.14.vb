@@ -42,7 +42,7 @@ Partial Public Class Form5
             AxFTEN31.quellPfad = myDir & Chr(0) & Chr(0)
             AxFTEN31.zielPfad = myDir & Chr(0) & Chr(0)
             AxFTEN31.random1 = 0
-            AxFTEN31.appPfad = Application_UserAppDataPath() & Chr(0) & Chr(0)
+            AxFTEN31.appPfad = Application.UserAppDataPath & Chr(0) & Chr(0)
             AxFTEN31.shredd()
             ' The success message appears only when retVal is 0 and cmdEDS is 0.
             If AxFTEN31.retVal = 0 And cmdEDS = 0 Then MsgBox(trans(263), vbInformation, "DalleLix")
@@ -50,9 +50,9 @@ Partial Public Class Form5
 
         ' These three files are deleted on every pass that reaches here, whichever branch ran
         ' above.
-        killer(Application_UserAppDataPath() & "\SF-v618-p_a_s_s_p_h_r_a_s_e.txt")
-        killer(Application_UserAppDataPath() & "\SF-v618-f_o_l_d_e_r.txt")
-        killer(Application_UserAppDataPath() & "\SF-v618-f_i_l_e.txt")
+        killer(Application.UserAppDataPath & "\SF-v618-p_a_s_s_p_h_r_a_s_e.txt")
+        killer(Application.UserAppDataPath & "\SF-v618-f_o_l_d_e_r.txt")
+        killer(Application.UserAppDataPath & "\SF-v618-f_i_l_e.txt")
         Exit While
         End While
         clearDir()

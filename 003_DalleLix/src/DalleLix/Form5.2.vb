@@ -8,6 +8,8 @@ Partial Public Class Form5
     Inherits System.Windows.Forms.Form
     Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
         Dim clipboarded As String
+        ' Mono finalizes the form at exit, after End: its controls are gone by then.
+        If Not disposing Then Exit Sub
         If lizens = "nicht ok" Then
             GoTo l9
         End If
@@ -137,7 +139,7 @@ shadowedit:
     Public Sub f_i_l_eF_o_l_d_e_rGen(ByVal filePath As String)
         ' FreeFile avoids clashing with the fixed number 14.
         Dim fileNum As Integer = FreeFile()
-        FileOpen(fileNum, Application_UserAppDataPath() & "\SF-v618-f_i_l_e.txt", OpenMode.Output, OpenAccess.Default, OpenShare.Default)
+        FileOpen(fileNum, Application.UserAppDataPath & "\SF-v618-f_i_l_e.txt", OpenMode.Output, OpenAccess.Default, OpenShare.Default)
         ' Keeps the name from the last backslash on, backslash included: "C:\a\b.txt" has its last
         ' backslash at 5, so Mid takes 10-5+1=6 chars, "\b.txt". With no backslash the start is 0
         ' and Mid throws.
@@ -150,7 +152,7 @@ shadowedit:
         Print(fileNum, "eNd*oF*fIlE" & vbNullChar & vbCr & vbLf)
         FileClose(fileNum)
         fileNum = FreeFile()
-        FileOpen(fileNum, Application_UserAppDataPath() & "\SF-v618-f_o_l_d_e_r.txt", OpenMode.Output, OpenAccess.Default, OpenShare.Default)
+        FileOpen(fileNum, Application.UserAppDataPath & "\SF-v618-f_o_l_d_e_r.txt", OpenMode.Output, OpenAccess.Default, OpenShare.Default)
         Print(fileNum, "SF-v618" & vbNullChar & vbCr & vbLf)
         Print(fileNum, "eNd*oF*fIlE" & vbNullChar & vbCr & vbLf)
         FileClose(fileNum)

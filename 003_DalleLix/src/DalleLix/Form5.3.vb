@@ -157,12 +157,12 @@ antrag:
 
             Dim file As Integer
             file = FreeFile() ' Get unused file number.
-            FileOpen(file, Application_UserAppDataPath + "\" + "SF-v618" + "-f_i_l_e.txt", OpenMode.Output) ' Open file.
+            FileOpen(file, Application.UserAppDataPath + "\" + "SF-v618" + "-f_i_l_e.txt", OpenMode.Output) ' Open file.
 
             ' anzahl is reused as the loop counter and is reset to the file count afterwards.
             For anzahl = 1 To OpenFileDialog1.FileNames.Length
 
-                pfadname = OpenFileDialog1.FileNames.GetValue(CInt(anzahl - 1))
+                pfadname = Replace(OpenFileDialog1.FileNames.GetValue(CInt(anzahl - 1)), "/", "\")
                 ' The name keeps its leading backslash. For "C:\d\a.txt" the cut starts at 5 with
                 ' length 6, giving "\a.txt".
                 Print(file, Mid(pfadname, InStrRev(pfadname, "\"), Len(pfadname) - InStrRev(pfadname, "\") + 1) + vbNullChar + vbCr + vbLf)
@@ -180,7 +180,7 @@ antrag:
 
             ' The folder list holds only the tag line and the end marker.
             file = FreeFile() ' Get unused file number.
-            FileOpen(file, Application_UserAppDataPath + "\" + "SF-v618" + "-f_o_l_d_e_r.txt", OpenMode.Output) ' Open file.
+            FileOpen(file, Application.UserAppDataPath + "\" + "SF-v618" + "-f_o_l_d_e_r.txt", OpenMode.Output) ' Open file.
             Print(file, "SF-v618" + vbNullChar + vbCr + vbLf)
             Print(file, "eNd*oF*fIlE" + vbNullChar + vbCr + vbLf)
             FileClose(file)
@@ -193,7 +193,7 @@ antrag:
 
         End If
         ' With several files selected, FileName is the first of them.
-        amie = OpenFileDialog1.FileName
+        amie = Replace(OpenFileDialog1.FileName, "/", "\")
 
 
 Speichern:
@@ -304,7 +304,7 @@ Neu2:
             End With
 ' Names without a usable extension jump straight here and are still checked for write access.
 Zugriff:
-            amie = SaveFileDialog1.FileName
+            amie = Replace(SaveFileDialog1.FileName, "/", "\")
 
 
             ' If the target cannot be written, the save dialog reopens. This repeats until a

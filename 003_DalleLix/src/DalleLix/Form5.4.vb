@@ -134,7 +134,7 @@ nochnet:
     Function rndToDisc()
         On Error GoTo nixdrin
         ' turn working random key into disc to remember for next start.
-        FileOpen(7, Application.UserAppDataPath & "\" & "ndm.txt", OpenMode.Output)
+        FileOpen(7, Application_UserAppDataPath() & "\ndm.txt", OpenMode.Output)
         Print(7, rr)
         Print(7, seed1)
         Print(7, seed2)
@@ -146,8 +146,8 @@ nixdrin:
     Function rndFromDisc()
         On Error GoTo nixda
         Dim seedh As Long
-        If Dir(Application.UserAppDataPath & "\" & "ndm.txt") = "" Then GoTo nixda
-        FileOpen(7, Application.UserAppDataPath & "\" & "ndm.txt", OpenMode.Input)
+        If Dir(Application_UserAppDataPath() & "\ndm.txt") = "" Then GoTo nixda
+        FileOpen(7, Application_UserAppDataPath() & "\ndm.txt", OpenMode.Input)
         Input(7, rr)
         Input(7, seed1)
         Input(7, seed2)

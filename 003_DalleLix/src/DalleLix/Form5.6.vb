@@ -233,7 +233,7 @@ notDoubleClick:
                 <> ".shy" And rigt(cmdSRC, 4) _
                 <> ".zip" And rigt(cmdSRC, 5) _
                 <> ".html" And rigt(cmdSRC, 4) _
-                <> ".htm" And rigt(cmdSRC, 6) <> ".hta" Then
+                <> ".htm" And rigt(cmdSRC, 4) <> ".hta" Then
             MsgBox("Command line error: source file was not encrypted by DalleLix.", vbCritical, "DalleLix")
             GoTo endofcmd
         End If
@@ -246,7 +246,7 @@ notDoubleClick:
 
         If edsxx = 1 And rigt(cmdDEST, 4) <> _
                 ".zip" And rigt(cmdDEST, 4) <> ".hta" And rigt(cmdDEST, 5) <> _
-                ".html" And rigt(cmdDEST, 6) <> _
+                ".html" And rigt(cmdDEST, 4) <> _
                 ".htm" And rigt(cmdDEST, 4) <> ".shy" Then
             MsgBox(trans(144), vbCritical + vbOKOnly, "DalleLix")
             GoTo endofcmd

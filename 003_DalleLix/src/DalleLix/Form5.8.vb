@@ -45,23 +45,9 @@ Partial Public Class Form5
         Dim i22 As Double
         i = 0
 
-        alfabet = "¿¿¿¿¿¿¿¿¿" & vbTab & vbLf & "¿¿" & vbCr & "¿¿¿¿¿¿¿¿¿¿¿¿¿¿¿¿¿¿" _
-        & " !" & Chr(34) & "#$%&'()*+," _
-        & "-./0123456789:;<=>?@ABCDEFGHIJKLMNOPQRSTUVWXYZ[\]^_`abcdefghijklmnopqrstuvwxyz" & _
-        "{|}~" & Chr(127) & "€" & Chr(129) & Chr(147) & Chr(142) & _
-        Chr(143) & Chr(138) & Chr(128) & Chr(136) & Chr(137) & "ö" & Chr(141) & "-" & "-" & Chr(144) & _
-           Chr(145) & Chr(146) & Chr(147) & Chr(142) & Chr(153) & "--" & _
-           Chr(152) & Chr(157) & Chr(154) & Chr(156) & Chr(157) & Chr(158) & _
-           Chr(159) & Chr(191) & Chr(161) & Chr(162) & Chr(163) & Chr(164) & _
-           Chr(165) & Chr(166) & Chr(167) & Chr(168) & Chr(169) & Chr(170) & _
-           Chr(171) & Chr(172) & Chr(173) & Chr(174) & Chr(175) & Chr(176) & _
-           Chr(177) & Chr(178) & Chr(179) & Chr(180) & Chr(181) & Chr(182) & _
-           Chr(183) & Chr(184) & Chr(185) & Chr(186) & Chr(187) & Chr(188) & _
-           Chr(189) & Chr(190) & Chr(191) & "À" _
-        & "Á" & "Â" & "Ã" & Chr(196) & "Å" & Chr(198) & Chr(199) & Chr(200) & Chr(201) & _
-        Chr(202) & Chr(203) & "Ì" & "Í" & "Î" & "Ï" & Chr(240) & "Ñ" & Chr(242) & Chr(243) & Chr(244) & Chr(245) & _
-        Chr(246) & Chr(247) & Chr(248) & Chr(249) & Chr(250) & Chr(251) & Chr(252) & Chr(253) & Chr(254) _
-        & Chr(191) & Chr(191)
+        alfabet = "¿¿¿¿¿¿¿¿¿" & vbTab & vbLf & "¿¿" & vbCr & "¿¿¿¿¿¿¿¿¿¿¿¿¿¿¿¿¿¿ !" & Chr(34) & "#$%&'()*+,-./0123456789:;<=>?@ABCDEFGHIJKLMNOPQRSTUVWXYZ[\]^_`abcdefghijklmnopqrstuvwxyz{|}~" & ChrW(127) _
+                                & "€ü‚ƒä…á‡ˆ‰Š‹Œ" & ChrW(141) & "Ä" & ChrW(143) & ChrW(144) & "‘’" & Chr(147) & "ö•--˜ÖÜ›œ" & ChrW(157) & "žŸ¿¡¢£¤¥¦§¨©ª«¬" & ChrW(173) _
+                                & "®¯°±²³´µ¶·¸¹º»¼½¾¿ÀÁÂÃÄÅÆÇÈÉÊËÌÍÎÏÐÑÒÓÔÕÖ×ØÙÚÛÜÝÞßà¿âãäåæçèéêëìíîïðñòóôõö÷øùúûüýþÿ¿"
         Dim deKey As String
         deKey = "         "
 

@@ -222,7 +222,7 @@ machWeiter:
     Private Sub tokeyfield_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tokeyfield.Click
 
         Dim clipboardDaten As System.Windows.Forms.IDataObject = System.Windows.Forms.Clipboard.GetDataObject
-        If clipboardDaten.GetDataPresent(System.Windows.Forms.DataFormats.Text) Then
+        If clipboardDaten IsNot Nothing AndAlso clipboardDaten.GetDataPresent(System.Windows.Forms.DataFormats.Text) Then
             'Textfeld mit Text aus Clipboard füllen, aber vorher Steuerzeichen ausfiltern
             steuerzeichenFiltern(clipboardDaten.GetData(System.Windows.Forms.DataFormats.Text, True))
         End If
