@@ -18,6 +18,7 @@ Public Class Driver
                                 Catch ex As Exception
                                     failure = If(ex.InnerException, ex).ToString()
                                     Console.WriteLine("SCENARIO FAILED: " & failure)
+                                    Console.WriteLine("OPEN WINDOWS: " & String.Join(" | ", Forms().Select(Function(f) f.GetType().Name & " """ & f.Text & """ " & f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)?.GetValue(f))))
                                     Environment.Exit(1)
                                 End Try
                             End Sub)
@@ -34,6 +35,8 @@ Public Class Driver
         main.BeginInvoke(New MethodInvoker(AddressOf main.Close))
         Dim box = Dialog("MessageBoxForm", 5)
         If box IsNot Nothing Then Press(box, "No")
+        ' Mono may drop the close while a message box just answered is still ending: try again.
+        If Not WaitFor(Function() main.IsDisposed, 10) Then Leave()
     End Sub
 
     Public Shared Function Forms() As Form()
@@ -127,9 +130,9 @@ Public Class Driver
         Assert.True(box IsNot Nothing, "no file dialog")
         Ui(box, Sub()
                     Dim owner = box.GetType().GetField("owner", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(box)
-                    Dim name = CType(owner.GetType().GetField("fileNameComboBox", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(owner), ComboBox)
+                    Dim name = CType(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(owner), ComboBox)
                     name.Text = path
-                    CType(owner.GetType().GetField("openSaveButton", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(owner), Button).PerformClick()
+                    CType(GetType(FileDialog).GetField("openSaveButton", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(owner), Button).PerformClick()
                 End Sub)
         WaitFor(Function() box.IsDisposed OrElse Not box.Visible, 10)
     End Sub
@@ -146,4 +149,54 @@ Public Class Driver
                 End Sub)
         WaitFor(Function() box.IsDisposed OrElse Not box.Visible, 10)
     End Sub
+
+    ' Accepts the licence agreement through Form4's own button and seeds the random generator.
+    Public Shared Sub Accept()
+        Dim agreement = Dialog("DalleLix.Form4")
+        Assert.True(agreement IsNot Nothing, "no agreement")
+        Dim title = Text(agreement)
+        Click(agreement, "Button1")
+        WaitFor(Function() Text(agreement) <> title, 10)
+        SetText(agreement, "TextBox1", "seed the generator")
+        Click(agreement, "Button1")
+        WaitFor(Function() agreement.IsDisposed, 10)
+    End Sub
+
+    ' The text of a translation id, as trans(id) reads it from the program folder.
+    Public Shared Function Trans(id As Integer) As String
+        Dim line = File.ReadAllLines(Path.Combine(Application.StartupPath, "obralio", "translations prg.txt"), System.Text.Encoding.Default).First(Function(l) l.StartsWith("0" & id & "#"))
+        Return line.Substring(line.IndexOf("#"c) + 1).Trim()
+    End Function
+
+    ' A path under the install's home folder, in the backslash form the program uses.
+    Public Shared Function Home(name As String) As String
+        Return (Environment.GetEnvironmentVariable("HOME") & "\" & name).Replace("/", "\")
+    End Function
+
+    ' Waits until the form's title reads the expected text, and asserts it.
+    Public Shared Sub WaitTitle(form As Form, expected As String, Optional seconds As Integer = 15)
+        WaitFor(Function() Text(form) = expected, seconds)
+        Assert.Equal(expected, Text(form))
+    End Sub
+
+    ' Answers the font dialog with a font and colour, as if picked there, and presses OK.
+    Public Shared Sub ChooseFont(font As Drawing.Font, color As Drawing.Color)
+        Dim box = Dialog("DialogForm")
+        Assert.True(box IsNot Nothing, "no font dialog")
+        Ui(box, Sub()
+                    Dim owner = CType(box.GetType().GetField("owner", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(box), FontDialog)
+                    owner.Font = font
+                    owner.Color = color
+                    CType(GetType(FontDialog).GetField("okButton", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(owner), Button).PerformClick()
+                End Sub)
+        WaitFor(Function() box.IsDisposed OrElse Not box.Visible, 10)
+    End Sub
+
+    ' Form5 once its Load has run: Program() can come back before Load starts.
+    Public Shared Function Loaded() As Form
+        Dim main = Program()
+        WaitFor(Function() Not String.IsNullOrEmpty(Field(Of String)(main, "translations_prg")))
+        Ui(main, Function() True)
+        Return main
+    End Function
 End Class
