@@ -14,7 +14,12 @@ Public Class Driver
         Dim t As New Thread(Sub()
                                 Try
                                     scenario.Invoke(Nothing, Nothing)
-                                    If Application.OpenForms.Count > 0 Then Leave()
+                                    If Application.OpenForms.Count > 0 Then
+                                        Leave()
+                                        ' Mono sometimes keeps Application.Run going after the form is gone.
+                                        Thread.Sleep(5000)
+                                        Environment.Exit(0)
+                                    End If
                                 Catch ex As Exception
                                     failure = If(ex.InnerException, ex).ToString()
                                     Console.WriteLine("SCENARIO FAILED: " & failure)
@@ -95,7 +100,12 @@ Public Class Driver
 
     Public Shared Sub SetText(form As Form, name As String, value As String)
         Dim c = Control(form, name)
-        Ui(form, Sub() c.Text = value)
+        Try
+            Ui(form, Sub() c.Text = value)
+        Catch ex As Exception When If(ex.InnerException, ex).Message.StartsWith("Item has already been added")
+            ' Mono's text layout cache (Line.RecalculateLine) now and then trips over its own key.
+            Ui(form, Sub() c.Text = value)
+        End Try
     End Sub
 
     ' Waits for a window of the given type name (MessageBoxForm, a file dialog's DialogForm, ...).

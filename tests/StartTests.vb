@@ -8,7 +8,7 @@ Public Class StartTests
     End Sub
 
     Public Shared Sub FirstStart()
-        Dim main = Driver.Program()
+        Dim main = Driver.Loaded()
         Dim agreement = Driver.Dialog("DalleLix.Form4")
         Assert.NotNull(agreement)
         For Each name In {"Text1", "Textzwei", "generateRND", "loadkey", "savekey", "keytoclip", "tokeyfield", "clearkey",

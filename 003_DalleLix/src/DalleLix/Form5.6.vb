@@ -181,8 +181,8 @@ notDoubleClick:
             GoTo endofcmd
         End If
 
-        If rigt(cmdSRC, 4) = ".html" And _
-                rigt(cmdDEST, 4) = ".html" Then
+        If rigt(cmdSRC, 5) = ".html" And _
+                rigt(cmdDEST, 5) = ".html" Then
             MsgBox(trans(238), vbCritical + vbOKOnly, "DalleLix")
             GoTo endofcmd
         End If
@@ -222,7 +222,7 @@ notDoubleClick:
         End If
 
         If edsxx = 1 Then
-            If (rigt(cmdDEST, 4) = ".zip" Or rigt(cmdDEST, 4) = ".hta" Or rigt(cmdDEST, 5) = ".html" Or rigt(cmdDEST, 5) = ".htm") And (rigt(cmdSRC, 4) <> ".txt" And rigt(cmdSRC, 4) <> ".htm" And rigt(cmdSRC, 5) <> ".html") Then
+            If (rigt(cmdDEST, 4) = ".zip" Or rigt(cmdDEST, 4) = ".hta" Or rigt(cmdDEST, 5) = ".html" Or rigt(cmdDEST, 4) = ".htm") And (rigt(cmdSRC, 4) <> ".txt" And rigt(cmdSRC, 4) <> ".htm" And rigt(cmdSRC, 5) <> ".html") Then
                 MsgBox(trans(143), vbCritical + vbOKOnly, "DalleLix")
                 GoTo endofcmd
             End If
@@ -264,7 +264,7 @@ notDoubleClick:
         End If
 
         If (edsxx = 1 Or edsxx = 2) And rigt(cmdDEST, 1) = "\" And _
-                  (rigt(cmdSRC, 4) = ".zip" Or rigt(cmdSRC, 4) = ".hta" Or rigt(cmdSRC, 4) = ".html" Or rigt(cmdSRC, 4) = ".htm") _
+                  (rigt(cmdSRC, 4) = ".zip" Or rigt(cmdSRC, 4) = ".hta" Or rigt(cmdSRC, 5) = ".html" Or rigt(cmdSRC, 4) = ".htm") _
         Then
             MsgBox("Command line error: if you are looking to decode a secured webpage (.zip, .hta or .html), you have to specify a complete destination path with destination file, for example: dest=c:\myfolder\myFile.txt", vbCritical, "DalleLix")
             GoTo endofcmd
