@@ -120,7 +120,7 @@ ende:
                     Exit Sub
                 End If
                 If dd = DialogResult.OK Then
-                    druck.PrinterSettings = PrintDialog1.PrinterSettings
+                    druck.PrinterSettings = aDialog.PrinterSettings
                     druck.Print()
                 End If
             Catch ex As Exception
