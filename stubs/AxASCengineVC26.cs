@@ -12,6 +12,7 @@ using System.IO;
 using System.Linq;
 using System.Text;
 using StandIns;
+using static StandIns.Sealing;
 
 namespace AxASCengineVC26Lib
 {
@@ -140,14 +141,6 @@ namespace AxASCengineVC26Lib
         static void Write(string path, string text)
         {
             File.WriteAllBytes(path, Encoding.Default.GetBytes(text));
-        }
-
-        static string Clean(string path)
-        {
-            path = path ?? "";
-            int nul = path.IndexOf('\0');
-            if (nul >= 0) path = path.Substring(0, nul);
-            return path.Replace('\\', Path.DirectorySeparatorChar);
         }
     }
 }

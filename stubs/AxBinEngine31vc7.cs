@@ -11,6 +11,7 @@ using System.IO;
 using System.Linq;
 using System.Text;
 using StandIns;
+using static StandIns.Sealing;
 
 namespace AxBinEngine31vc7Lib
 {
@@ -134,14 +135,6 @@ namespace AxBinEngine31vc7Lib
             string key = passwort ?? "";
             if (key.IndexOf('\0') >= 0) key = key.Substring(0, key.IndexOf('\0'));
             return passcs >= 0 && passcs + 1 < key.Length ? key.Substring(0, passcs + 1) : key;
-        }
-
-        static string Clean(string path)
-        {
-            path = path ?? "";
-            int nul = path.IndexOf('\0');
-            if (nul >= 0) path = path.Substring(0, nul);
-            return path.Replace('\\', Path.DirectorySeparatorChar);
         }
     }
 }

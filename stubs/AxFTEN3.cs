@@ -15,6 +15,7 @@ using System.IO;
 using System.Linq;
 using System.Text;
 using StandIns;
+using static StandIns.Sealing;
 
 namespace AxFTEN3Lib
 {
@@ -253,14 +254,6 @@ namespace AxFTEN3Lib
         static string Combine(string root, string relative)
         {
             return Path.Combine(root, Clean(relative).Replace('/', Path.DirectorySeparatorChar).TrimStart(Path.DirectorySeparatorChar));
-        }
-
-        static string Clean(string path)
-        {
-            path = path ?? "";
-            int nul = path.IndexOf('\0');
-            if (nul >= 0) path = path.Substring(0, nul);
-            return path.Replace('\\', Path.DirectorySeparatorChar);
         }
     }
 }

@@ -113,6 +113,15 @@ namespace StandIns
         }
 
         // Overwrites the file's contents once with random bytes and forces them to the disk.
+        // A path as the callers hand it over: cut at its first Chr(0), backslashes as this system's.
+        internal static string Clean(string path)
+        {
+            path = path ?? "";
+            int nul = path.IndexOf('\0');
+            if (nul >= 0) path = path.Substring(0, nul);
+            return path.Replace('\\', Path.DirectorySeparatorChar);
+        }
+
         internal static void Overwrite(string path)
         {
             File.SetAttributes(path, FileAttributes.Normal);

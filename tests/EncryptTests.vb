@@ -22,14 +22,19 @@ Public Class EncryptTests
         Assert.DoesNotContain("<##cypher##>", page)
     End Sub
 
-    Public Shared Sub TypedText()
-        Dim main = Driver.Loaded()
+    ' Accepts the agreement and encrypts the typed text with "save after encoding" ticked.
+    Public Shared Sub EncryptToPage(main As Form, page As String)
         Driver.Accept()
         Driver.Ui(main, Sub() CType(Driver.Control(main, "saveafterenc"), CheckBox).Checked = True)
         Driver.SetText(main, "Text1", Key)
         Driver.SetText(main, "Textzwei", Plain)
         Driver.Click("verschl")
-        Driver.ChooseFile(Driver.Home("page.hta"))
+        Driver.ChooseFile(Driver.Home(page))
+    End Sub
+
+    Public Shared Sub TypedText()
+        Dim main = Driver.Loaded()
+        EncryptToPage(main, "page.hta")
         Assert.NotNull(Driver.WaitFor(Function() Driver.Text(main, "Textzwei").Contains("((((0700")))
         Assert.DoesNotContain(Plain, Driver.Text(main, "Textzwei"))
     End Sub
@@ -119,12 +124,7 @@ Public Class EncryptTests
 
     Public Shared Sub Zip()
         Dim main = Driver.Loaded()
-        Driver.Accept()
-        Driver.Ui(main, Sub() CType(Driver.Control(main, "saveafterenc"), CheckBox).Checked = True)
-        Driver.SetText(main, "Text1", Key)
-        Driver.SetText(main, "Textzwei", Plain)
-        Driver.Click("verschl")
-        Driver.ChooseFile(Driver.Home("page.zip"))
+        EncryptToPage(main, "page.zip")
         Assert.StartsWith("Internal zip error", Driver.Answer("OK"))
         Driver.Answer("OK")
         Assert.NotNull(Driver.WaitFor(Function() Driver.Text(main, "Textzwei").Contains("((((0700")))
