@@ -28,11 +28,22 @@ Public Class Driver
                                 End Try
                             End Sub)
         t.IsBackground = True
+        ' Mono's text layout (Line.RecalculateLine) now and then adds a font to its kerning table
+        ' that is there already and throws "Item has already been added": let a second add pass.
+        GetType(TextBox).Assembly.GetType("System.Windows.Forms.Line").GetField("kerning_fonts", BindingFlags.Static Or BindingFlags.NonPublic).SetValue(Nothing, New KerningTable())
         t.Start()
         DalleLix.Form5.Main()
         t.Join(60000)
         Environment.Exit(If(failure Is Nothing, 0, 1))
     End Sub
+
+    Private Class KerningTable
+        Inherits Hashtable
+
+        Public Overrides Sub Add(key As Object, value As Object)
+            Me(key) = value
+        End Sub
+    End Class
 
     ' Closes the main window and answers "No" to the clipboard question.
     Public Shared Sub Leave()
@@ -100,12 +111,7 @@ Public Class Driver
 
     Public Shared Sub SetText(form As Form, name As String, value As String)
         Dim c = Control(form, name)
-        Try
-            Ui(form, Sub() c.Text = value)
-        Catch ex As Exception When If(ex.InnerException, ex).Message.StartsWith("Item has already been added")
-            ' Mono's text layout cache (Line.RecalculateLine) now and then trips over its own key.
-            Ui(form, Sub() c.Text = value)
-        End Try
+        Ui(form, Sub() c.Text = value)
     End Sub
 
     ' Waits for a window of the given type name (MessageBoxForm, a file dialog's DialogForm, ...).
