@@ -112,7 +112,6 @@ namespace StandIns
             }
         }
 
-        // Overwrites the file's contents once with random bytes and forces them to the disk.
         // A path as the callers hand it over: cut at its first Chr(0), backslashes as this system's.
         internal static string Clean(string path)
         {
@@ -122,6 +121,7 @@ namespace StandIns
             return path.Replace('\\', Path.DirectorySeparatorChar);
         }
 
+        // Overwrites the file's contents once with random bytes and forces them to the disk.
         internal static void Overwrite(string path)
         {
             File.SetAttributes(path, FileAttributes.Normal);

@@ -69,7 +69,7 @@ Public Class CommandLineTests
         Dim install = Accepted()
         Dim key = " key=" & Arg(install, "key.txt")
         Dim src = " src=" & Arg(install, "plain.txt")
-        Dim trans = Function(id As Integer) File.ReadAllLines(Path.Combine(install.Folder, "obralio", "translations prg.txt")).First(Function(l) l.StartsWith("0" & id & "#")).Substring(5).Trim()
+        Dim trans = Function(id As Integer) Driver.Trans(id, install.Folder)
         File.WriteAllText(Path.Combine(install.Home, "photo.jpg"), "not text")
         For Each refusal In {Tuple.Create("encode" & src & " dest=" & Arg(install, "page.hta") & " key=" & Arg(install, "none.txt"), trans(133)),
                              Tuple.Create("encode dest=" & Arg(install, "page.hta") & src & key, trans(131)),

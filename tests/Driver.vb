@@ -1,6 +1,3 @@
-Imports System.Reflection
-Imports System.Threading
-
 ' Runs inside the process that Install.Run starts: starts the program through DalleLix.Form5.Main,
 ' as its own exe does, and drives it from a second thread as a user would, through its buttons
 ' and the dialogs they open. The scenario is a Shared Sub named by DALLELIX_SCENARIO.
@@ -178,9 +175,9 @@ Public Class Driver
         WaitFor(Function() agreement.IsDisposed, 10)
     End Sub
 
-    ' The text of a translation id, as trans(id) reads it from the program folder.
-    Public Shared Function Trans(id As Integer) As String
-        Dim line = File.ReadAllLines(Path.Combine(Application.StartupPath, "obralio", "translations prg.txt"), System.Text.Encoding.Default).First(Function(l) l.StartsWith("0" & id & "#"))
+    ' The text of a translation id, as trans(id) reads it from the program folder (this one's by default).
+    Public Shared Function Trans(id As Integer, Optional folder As String = Nothing) As String
+        Dim line = File.ReadAllLines(Path.Combine(If(folder, Application.StartupPath), "obralio", "translations prg.txt"), System.Text.Encoding.Default).First(Function(l) l.StartsWith("0" & id & "#"))
         Return line.Substring(line.IndexOf("#"c) + 1).Trim()
     End Function
 

@@ -2,6 +2,11 @@ Namespace DalleLix
 Partial Public Class Form5
     Inherits System.Windows.Forms.Form
 
+    ' A key character is written as its place in this alphabet (encoder) and read back by it (decoder).
+    Private Shared ReadOnly keyAlphabet As String = "¿¿¿¿¿¿¿¿¿" & vbTab & vbLf & "¿¿" & vbCr & "¿¿¿¿¿¿¿¿¿¿¿¿¿¿¿¿¿¿ !" & Chr(34) & "#$%&'()*+,-./0123456789:;<=>?@ABCDEFGHIJKLMNOPQRSTUVWXYZ[\]^_`abcdefghijklmnopqrstuvwxyz{|}~" & ChrW(127) _
+                                & "€ü‚ƒä…á‡ˆ‰Š‹Œ" & ChrW(141) & "Ä" & ChrW(143) & ChrW(144) & "‘’" & Chr(147) & "ö•--˜ÖÜ›œ" & ChrW(157) & "žŸ¿¡¢£¤¥¦§¨©ª«¬" & ChrW(173) _
+                                & "®¯°±²³´µ¶·¸¹º»¼½¾¿ÀÁÂÃÄÅÆÇÈÉÊËÌÍÎÏÐÑÒÓÔÕÖ×ØÙÚÛÜÝÞßà¿âãäåæçèéêëìíîïðñòóôõö÷øùúûüýþÿ¿"
+
     Private Sub encoder()
         Dim pass, z, e, file As String
         killer((Application_UserAppDataPath & "\SF-v618-p_a_s_s_p_h_r_a_s_e.txt"))
@@ -39,9 +44,7 @@ Partial Public Class Form5
             showShop()
             GoTo ende
         End If
-        alf = "¿¿¿¿¿¿¿¿¿" & vbTab & vbLf & "¿¿" & vbCr & "¿¿¿¿¿¿¿¿¿¿¿¿¿¿¿¿¿¿ !" & Chr(34) & "#$%&'()*+,-./0123456789:;<=>?@ABCDEFGHIJKLMNOPQRSTUVWXYZ[\]^_`abcdefghijklmnopqrstuvwxyz{|}~" & ChrW(127) _
-                                & "€ü‚ƒä…á‡ˆ‰Š‹Œ" & ChrW(141) & "Ä" & ChrW(143) & ChrW(144) & "‘’" & Chr(147) & "ö•--˜ÖÜ›œ" & ChrW(157) & "žŸ¿¡¢£¤¥¦§¨©ª«¬" & ChrW(173) _
-                                & "®¯°±²³´µ¶·¸¹º»¼½¾¿ÀÁÂÃÄÅÆÇÈÉÊËÌÍÎÏÐÑÒÓÔÕÖ×ØÙÚÛÜÝÞßà¿âãäåæçèéêëìíîïðñòóôõö÷øùúûüýþÿ¿"
+        alf = keyAlphabet
 
         z = ""
 

@@ -295,7 +295,7 @@ weiter:
         If Not saveafterenc.Checked Then Me.Text = trans(197)
     End Sub
 
-    Private Sub EingabeFeldAlsDatei(ByVal source, ByVal Textzwei)
+    Friend Shared Sub EingabeFeldAlsDatei(ByVal source, ByVal Textzwei)
         Dim tempStr As String = ""
         Dim neuzeileposition As Long
         Dim startposition As Long = 0

@@ -45,9 +45,7 @@ Partial Public Class Form5
         Dim i22 As Double
         i = 0
 
-        alfabet = "¿¿¿¿¿¿¿¿¿" & vbTab & vbLf & "¿¿" & vbCr & "¿¿¿¿¿¿¿¿¿¿¿¿¿¿¿¿¿¿ !" & Chr(34) & "#$%&'()*+,-./0123456789:;<=>?@ABCDEFGHIJKLMNOPQRSTUVWXYZ[\]^_`abcdefghijklmnopqrstuvwxyz{|}~" & ChrW(127) _
-                                & "€ü‚ƒä…á‡ˆ‰Š‹Œ" & ChrW(141) & "Ä" & ChrW(143) & ChrW(144) & "‘’" & Chr(147) & "ö•--˜ÖÜ›œ" & ChrW(157) & "žŸ¿¡¢£¤¥¦§¨©ª«¬" & ChrW(173) _
-                                & "®¯°±²³´µ¶·¸¹º»¼½¾¿ÀÁÂÃÄÅÆÇÈÉÊËÌÍÎÏÐÑÒÓÔÕÖ×ØÙÚÛÜÝÞßà¿âãäåæçèéêëìíîïðñòóôõö÷øùúûüýþÿ¿"
+        alfabet = keyAlphabet
         Dim deKey As String
         deKey = "         "
 

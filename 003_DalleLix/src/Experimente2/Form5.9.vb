@@ -333,22 +333,7 @@ labelban:
     End Sub
 
     Private Sub EingabeFeldAlsDatei(ByVal source, ByVal Textzwei)
-        Dim tempStr As String = ""
-        Dim neuzeileposition As Long
-        Dim startposition As Long = 0
-        Do
-            neuzeileposition = InStr(Textzwei, Chr(10))
-            If neuzeileposition <= 0 Then Exit Do
-            Mid(Textzwei, neuzeileposition, 1) = Chr(13)
-            tempStr = tempStr + Mid(Textzwei, startposition + 1, neuzeileposition - startposition) + Chr(10)
-            startposition = neuzeileposition
-        Loop
-        If neuzeileposition < Len(Textzwei) Then
-            tempStr = tempStr + Mid(Textzwei, startposition + 1, Len(Textzwei) - neuzeileposition)
-        End If
-        FileOpen(9, source, OpenMode.Output)
-        Print(9, tempStr)
-        FileClose(9)
+        DalleLix.Form5.EingabeFeldAlsDatei(source, Textzwei)
     End Sub
 End Class
 End Namespace
