@@ -1,5 +1,3 @@
-Imports System.Threading
-
 ' Jobs 2 to 4: the licence agreement, the trial over starts and the activation dialog, as Form5's
 ' start and its buttons open them.
 Public Class LicenceTests

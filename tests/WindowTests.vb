@@ -1,6 +1,3 @@
-Imports System.Drawing
-Imports System.Threading
-
 ' Jobs 19 to 27: chat, font, print, about, manual, Did you know, the save-after check boxes, the
 ' window's layout and leaving, through Form5's buttons and the windows they open.
 Public Class WindowTests

@@ -1,6 +1,3 @@
-Imports System.Security.Cryptography
-Imports System.Text
-
 Namespace DalleLix
 ''' <summary>
 ''' Secure Private Chat: what is typed into innBox comes out encrypted with key in outBox,
