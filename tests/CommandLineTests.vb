@@ -7,11 +7,18 @@ Public Class CommandLineTests
         Return Path.Combine(install.Home, name).Replace("\", "/").Replace("/", "\\")
     End Function
 
+    ' A path as a shell on this system gives it: "/" and a folder with a capital letter.
+    Private Shared Function Typed(install As Install, name As String) As String
+        Return Path.Combine(install.Home, "Notes", name)
+    End Function
+
     Private Shared Function Accepted() As Install
         Dim install As New Install()
         install.Run("CommandLineTests.Accept")
         File.WriteAllText(Path.Combine(install.Home, "key.txt"), EncryptTests.Key)
         File.WriteAllText(Path.Combine(install.Home, "plain.txt"), EncryptTests.Plain)
+        Directory.CreateDirectory(Typed(install, ""))
+        File.WriteAllText(Typed(install, "plain.txt"), EncryptTests.Plain)
         Return install
     End Function
 
@@ -36,10 +43,11 @@ Public Class CommandLineTests
     <Fact>
     Public Sub EncodeAndDecodeAPageWithoutTheWindow()
         Dim install = Accepted()
-        install.Run("CommandLineTests.Quiet", "encode src=" & Arg(install, "plain.txt") & " dest=" & Arg(install, "page.hta") & " key=" & Arg(install, "key.txt"))
-        Assert.Contains("x700", File.ReadAllText(Path.Combine(install.Home, "page.hta")))
-        install.Run("CommandLineTests.Quiet", "decode src=" & Arg(install, "page.hta") & " dest=" & Arg(install, "back.txt") & " key=" & Arg(install, "key.txt"))
-        Assert.Equal(EncryptTests.Plain, File.ReadAllText(Path.Combine(install.Home, "back.txt")).Trim())
+        Dim key = " key=" & Path.Combine(install.Home, "key.txt")
+        install.Run("CommandLineTests.Quiet", "encode src=" & Typed(install, "plain.txt") & " dest=" & Typed(install, "Page.hta") & key)
+        Assert.Contains("x700", File.ReadAllText(Typed(install, "Page.hta")))
+        install.Run("CommandLineTests.Quiet", "decode src=" & Typed(install, "Page.hta") & " dest=" & Typed(install, "Back.txt") & key)
+        Assert.Equal(EncryptTests.Plain, File.ReadAllText(Typed(install, "Back.txt")).Trim())
     End Sub
 
     <Fact>
@@ -57,9 +65,9 @@ Public Class CommandLineTests
     Public Sub ShredAFileAndAFolder()
         Dim install = Accepted()
         ShyTests.MakeTree(install.Home)
-        install.Run("CommandLineTests.Quiet", "shred " & Arg(install, "plain.txt"))
+        install.Run("CommandLineTests.Quiet", "shred " & Typed(install, "plain.txt"))
         install.Run("CommandLineTests.Quiet", "shred " & Arg(install, "tree\"))
-        Assert.False(File.Exists(Path.Combine(install.Home, "plain.txt")))
+        Assert.False(File.Exists(Typed(install, "plain.txt")))
         Assert.False(Directory.Exists(Path.Combine(install.Home, "tree")))
     End Sub
 
@@ -101,6 +109,8 @@ Public Class CommandLineTests
     Public Shared Sub DoubleClicked()
         Assert.StartsWith("You double-clicked the file", Driver.Answer("OK"))
         Dim main = Driver.Loaded()
+        ' A start with arguments shows no "Did you know".
+        Assert.Null(Driver.Dialog("DalleLix.hilfe", 3))
         Driver.SetText(main, "Text1", EncryptTests.Key)
         Driver.Click("entschl")
         Driver.ChooseFolder(Driver.Home("out"))

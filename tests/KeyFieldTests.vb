@@ -3,6 +3,7 @@ Public Class KeyFieldTests
     <Fact>
     Public Sub GenerateKeyOffersToSaveIt()
         Dim install As New Install()
+        Directory.CreateDirectory(Path.Combine(install.Home, "Keys"))
         install.Run("KeyFieldTests.GenerateKey")
     End Sub
 
@@ -17,7 +18,19 @@ Public Class KeyFieldTests
         Driver.Answer("Yes")
         Driver.Press(Driver.Dialog("DialogForm"), "Cancel")
         Driver.WaitTitle(main, Driver.Trans(105))
-        Assert.NotEqual(first, Driver.Text(main, "Text1"))
+        Dim key = Driver.Text(main, "Text1")
+        Assert.NotEqual(first, key)
+        ' Saved into a folder with a capital letter, the key loads back the same, and the dialog
+        ' reopens in that folder.
+        Driver.Click("savekey")
+        Driver.ChooseFile(Driver.Home("Keys\generated.txt"))
+        Driver.WaitTitle(main, Driver.Trans(125))
+        Driver.Click("clearkey")
+        Driver.WaitTitle(main, Driver.Trans(186))
+        Driver.Click("loadkey")
+        Driver.ChooseFile("generated.txt")
+        Driver.WaitTitle(main, Driver.Trans(126))
+        Assert.Equal(key, Driver.Text(main, "Text1"))
     End Sub
 
     <Fact>

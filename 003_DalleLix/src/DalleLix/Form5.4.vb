@@ -104,8 +104,8 @@ skip:
         On Error GoTo useplan2
         If Dir(Application.UserAppDataPath & "\" & dirdatei) = "" Then GoTo only1
         FileOpen(z, Application.UserAppDataPath & "\" & dirdatei, OpenMode.Input)
-        ' The stored folder is lowercased when read back.
-        pfad = Trim(LineInput(z).ToLower)
+        ' The stored folder is read back as it was written, case included.
+        pfad = Trim(LineInput(z))
         FileClose(z)
         ' A missing file, the text "no folder" or a read error all fall back to the documents
         ' folder.
@@ -230,9 +230,8 @@ loadnow:
             Exit Function
         End If
         If i = 2 Then
-            FileOpen(9, alpha, OpenMode.Output)
-            PrintLine(9, oldkey)
-            FileClose(9)
+            ' One byte a character, in the code page through which ladeKey's Chr reads it back.
+            File.WriteAllText(alpha, oldkey & vbCrLf, Encoding.GetEncoding(Globalization.CultureInfo.CurrentCulture.TextInfo.ANSICodePage))
             Me.Text = trans(125)
             saveDefaultKey(alpha)
             Exit Function

@@ -57,7 +57,7 @@ shred3:
                 GoTo endofcmd
             End If
 
-            cmdSRC = Trim(Mid(orgStr, edsxx + 7, Len(orgStr) - edsxx + 1 - 7))
+            cmdSRC = Replace(Trim(Mid(orgStr, edsxx + 7, Len(orgStr) - edsxx + 1 - 7)), "/", "\")
             cmdDEST = cmdSRC
             If Dir(cmdSRC) = "" And Mid(cmdSRC, _
                     Len(cmdSRC), 1) <> "\" Then
@@ -110,7 +110,7 @@ notDoubleClick:
         End If
 
         If org > 2 And endPos > 2 Then
-            cmdSRC = Trim(Mid(Environment.CommandLine.ToLower(), org + startPos, endPos - org - startPos))
+            cmdSRC = Replace(Trim(Mid(Environment.CommandLine, org + startPos, endPos - org - startPos)), "/", "\")
         End If
 
         startPos = 5
@@ -128,7 +128,7 @@ notDoubleClick:
             GoTo endofcmd
         End If
         If org > 2 And endPos > 2 Then
-            cmdDEST = Trim(Mid(Environment.CommandLine.ToLower(), org + startPos, endPos - org - startPos))
+            cmdDEST = Replace(Trim(Mid(Environment.CommandLine, org + startPos, endPos - org - startPos)), "/", "\")
         End If
         If Trim(cmdDEST) = "" Then
             MsgBox("Command line error: destination path is missing.", vbCritical, "DalleLix")
@@ -143,7 +143,7 @@ notDoubleClick:
         End If
         endPos = Len(Environment.CommandLine) + 1
         If org > 2 And endPos > 2 Then
-            cmdKEY = Trim(Mid(Environment.CommandLine.ToLower(), org + startPos, endPos - org - startPos))
+            cmdKEY = Replace(Trim(Mid(Environment.CommandLine, org + startPos, endPos - org - startPos)), "/", "\")
         End If
         If Dir(cmdKEY) = "" Then
             MsgBox(trans(133) & " " & cmdKEY & " " & _

@@ -63,7 +63,7 @@ Partial Public Class Form5
         FileOpen(13, Application_UserAppDataPath() & "\z.txt", OpenMode.Input)
         Input(13, lizens)
         FileClose(13)
-        If Trim(lizens) = "nicht ok" Then EnterRndLicenseReg(0) Else DidUknow()
+        If Trim(lizens) = "nicht ok" Then EnterRndLicenseReg(0) Else If Environment.GetCommandLineArgs.Length = 1 Then DidUknow()
         readFont()
         FileOpen(14, Application_UserAppDataPath() & "\check.txt", OpenMode.Input)
         marker = LineInput(14)
