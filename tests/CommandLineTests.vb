@@ -16,7 +16,6 @@ Public Class CommandLineTests
         Dim install As New Install()
         install.Run("CommandLineTests.Accept")
         File.WriteAllText(Path.Combine(install.Home, "key.txt"), EncryptTests.Key)
-        File.WriteAllText(Path.Combine(install.Home, "plain.txt"), EncryptTests.Plain)
         Directory.CreateDirectory(Typed(install, ""))
         File.WriteAllText(Typed(install, "plain.txt"), EncryptTests.Plain)
         Return install
@@ -76,7 +75,7 @@ Public Class CommandLineTests
     Public Sub WrongLinesAreRefusedEachWithItsMessage()
         Dim install = Accepted()
         Dim key = " key=" & Arg(install, "key.txt")
-        Dim src = " src=" & Arg(install, "plain.txt")
+        Dim src = " src=" & Arg(install, Path.Combine("Notes", "plain.txt"))
         Dim trans = Function(id As Integer) Driver.Trans(id, install.Folder)
         File.WriteAllText(Path.Combine(install.Home, "photo.jpg"), "not text")
         For Each refusal In {Tuple.Create("encode" & src & " dest=" & Arg(install, "page.hta") & " key=" & Arg(install, "none.txt"), trans(133)),
