@@ -13,7 +13,7 @@ Public Class LicenceTests
     Public Shared Sub AcceptAgreement()
         Dim main = Driver.Loaded()
         Dim agreement = Driver.Dialog("DalleLix.Form4")
-        Assert.Equal("License Agreement", Driver.Text(agreement))
+        Driver.WaitTitle(agreement, "License Agreement")
         Driver.Click("shredder")
         Driver.WaitTitle(main, Driver.Trans(155))
         Driver.Click(agreement, "Button1")
@@ -62,7 +62,7 @@ Public Class LicenceTests
 
     ' Key-entry mode: installation code "M####-###"; a wrong key is refused, then 9 seconds pass.
     Public Shared Sub RefuseWrongKey(dialog As Form)
-        Assert.Equal("Activation Key entry", Driver.Text(dialog))
+        Driver.WaitTitle(dialog, "Activation Key entry")
         Assert.Matches("^M\d{3,4}-\d{3}$", Driver.Text(dialog, "Label4"))
         Driver.SetText(dialog, "TextBox1", "12345")
         Driver.Click(dialog, "Button1")
