@@ -10,6 +10,7 @@ Partial Class Form2
             End If
         End If
         MyBase.Dispose(disposing)
+        On Error Resume Next
         FileOpen(14, Application.StartupPath & "\m.txt", OpenMode.Output, OpenAccess.Default)
         Print(14, "inactive")
         FileClose(14)

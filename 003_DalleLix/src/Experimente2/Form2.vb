@@ -43,7 +43,7 @@ Public Class Form2
         FileOpen(6, Application.StartupPath + "\" + anleitungsdatei, OpenMode.Input, OpenAccess.Default)
         Me.Text = LineInput(6)
         txt = vbCrLf & vbCrLf & vbCrLf & vbCrLf & Me.Text & vbCr & vbLf
-        Do
+        Do Until EOF(6)
             lesen = LineInput(6)
             ' Whitespace-only lines are kept as empty lines.
             If Trim(lesen) = "" Then
@@ -57,6 +57,7 @@ Public Class Form2
                 Exit Do
             End If
         Loop
+        FileClose(6)
         Me.Text1.Text = txt
     End Sub
 

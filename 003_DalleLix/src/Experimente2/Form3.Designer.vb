@@ -10,6 +10,7 @@ Partial Class Form3
             End If
         End If
         MyBase.Dispose(disposing)
+        On Error Resume Next
         FileOpen(14, Application.StartupPath & "\about.txt", OpenMode.Output, OpenAccess.Default)
         Print(14, "inactive")
         FileClose(14)

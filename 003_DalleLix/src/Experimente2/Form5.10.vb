@@ -223,6 +223,7 @@ z:
         Textzwei.Refresh()
         Textzwei.Show()
 z:
+        FileClose(11)
     End Sub
     ''' <summary>
     ''' Only overwrites an existing font.txt and never creates one. It right-aligns the name in 30
@@ -238,8 +239,8 @@ z:
         FileOpen(11, Application.StartupPath & "\font.txt", OpenMode.Output)
         Dim a As String
         a = publicFontSizeStr
-        a = a & Mid("                              ", 1, 30 - Len(publicFontName)) & publicFontName
-        a = a & Mid("          ", 1, 10 - Len(publicFontColor)) & publicFontColor
+        a = a & RSet(publicFontName, 30)
+        a = a & RSet(publicFontColor, 10)
         a = Mid(a, 1, 45) & publicFontDeco
 
         Print(11, a)
@@ -275,7 +276,7 @@ z:
     ''' </summary>
     Private Sub dateiAttributeNormal(ByVal pfad)
         On Error GoTo z
-        If Dir(pfad) = "" Then Exit Sub
+        If Dir(pfad, FileAttribute.Hidden Or FileAttribute.System) = "" Then Exit Sub
         File.SetAttributes(pfad, FileAttributes.Normal)
 
 z:
@@ -334,7 +335,7 @@ z:
 
                 If result = DialogResult.OK Then
 
-                    a.PrinterSettings = PrintDialog1.PrinterSettings
+                    a.PrinterSettings = doPrint.PrinterSettings
                     a.Print()
 
                 End If
@@ -463,6 +464,8 @@ z:
                 If Len(Trim(oudpp)) + 1 < zeichProzeilpp Then
                 ElseIf zeilepp > 0 Then
                     zpp = Mid(oudpp, 1, zeilepp)
+                Else
+                    zeilepp = Len(oudpp) : xpp = zeilepp : ypp = zeilepp
                 End If
                 ' A line break inside the chunk ends the line instead: xpp excludes the break and
                 ' ypp steps past it. Example: "ab" CR LF "cd" gives ipp=3 and tpp=4, so "ab" is

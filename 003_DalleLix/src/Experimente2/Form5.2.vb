@@ -180,11 +180,11 @@ Partial Public Class Form5
                     GoTo 77777
                 End If
 
-                ' The Mid statement overwrites in place from the first dot without changing the
-                ' length, e.g. "C:\out.txt" with ".doc" becomes "C:\out.doc".
-                If InStr(dest, ".") > 0 Then
+                ' With a stored extension, the chosen file name's part from its first dot on is
+                ' replaced by it, e.g. "C:\out.txt" with ".docx" becomes "C:\out.docx".
+                If InStr(InStrRev(dest, "\") + 1, dest, ".") > 0 And extension <> ".*" Then
                     If rigt(dest, Len(extension)).ToLower() <> extension.ToLower() Then
-                        Mid(dest, InStr(dest, "."), Len(extension)) = extension
+                        dest = Mid(dest, 1, InStr(InStrRev(dest, "\") + 1, dest, ".") - 1) & extension
                     End If
                 End If
 
@@ -196,7 +196,7 @@ Partial Public Class Form5
 
                 ' x is passed to the engine as rand1 in the second pass: 5 when this comparison
                 ' differs, otherwise 0.
-                If Trim(fileName1) <> RSet(Trim(dest), Len(Trim(fileName1))) Then
+                If Trim(fileName1) <> Mid(Trim(dest), InStrRev(Trim(dest), "\") + 1) Then
                     x = 5
                 End If
 
@@ -265,6 +265,9 @@ Partial Public Class Form5
 
             Me.AxBinEngine31vc71.Visible = False
 
+            If AxBinEngine31vc71.fehler <> 0 Then
+                GoTo 66666
+            End If
             worker = Mid(Trim(dest), 1, iter)
             If Trim(fileName1) <> "MULTIPLE FILES" And Dir(Trim(dest)) = "" Then
                 If Dir(Trim(dest)) <> "" Then
@@ -292,7 +295,8 @@ Partial Public Class Form5
 
 
 66666:
-        ' Reached only when fehler is 2; unlike fehler 1, this also shows a message box.
+        ' Reached when fehler is 2 after the first pass or not 0 after the second; unlike fehler 1
+        ' of the first pass, this also shows a message box.
         Beep()
         Me.Text = trans(108) & " " & Trim(src) & " " & trans(109)
         x = MsgBox(trans(108) & " " & Trim(src) & " " & trans(109), 48, "DalleLix")

@@ -90,11 +90,11 @@ oppath:
 				.DefaultExt = endung
 				' This generic filter built from endung is replaced by the specific cases below.
 				' The last assignment that matches wins.
-				.Filter = "(*" + endung + ")|" + endung
+				.Filter = "(*" + endung + ")|*" + endung
 				
 				If endung <> "" Then
 					If InStr(endung, ".") > 0 Then
-						.DefaultExt = Mid(CStr(InStr(endung, ".") + 1), Len(endung) - InStr(endung, "."))
+						.DefaultExt = Mid(endung, InStr(endung, ".") + 1, Len(endung) - InStr(endung, "."))
 					End If
 				End If
 				
@@ -130,7 +130,7 @@ oppath:
 			' extension clears it.
 			zusatzheadline = Trans(110) & " "
 			'Open FileCommon
-			index = InStr(Trim(selectfiles.FileName), ".")
+			index = InStrRev(Trim(selectfiles.FileName), ".")
 			' With no dot, or a dot at position 1, the name is accepted without any extension
 			' check.
 			If Trim(selectfiles.FileName) = "" Or index < 2 Then
@@ -153,7 +153,7 @@ oppath:
 				End If
 				
 				If dirdatei = "k.txt" And aktion = 1 Then
-					If tempparsend <> ".key.txt" Then
+					If LCase(rigt(Trim(selectfiles.FileName), 8)) <> ".key.txt" Then
 						GoTo oppath
 					End If
 				End If
@@ -207,7 +207,7 @@ oppathz:
 					.FileName = defaultt
 				End If
 				.DefaultExt = endung
-				.Filter = "(*" + endung + ")|" + endung
+				.Filter = "(*" + endung + ")|*" + endung
 				
 				
 				.Title = zusatzheadline + headline
@@ -268,7 +268,7 @@ oppathz:
 			
 			zusatzheadline = Trans(110) & " "
 			
-			index = InStr(Trim(selectfiles.FileName), ".")
+			index = InStrRev(Trim(selectfiles.FileName), ".")
 			If Trim(selectfiles.FileName) = "" Or index < 2 Then
 				'do nothing return ""
 			Else
@@ -302,7 +302,7 @@ oppathz:
 				End If
 				
 				If dirdatei = "k.txt" And aktion = 2 Then
-					If tempparsend <> ".key.txt" Then
+					If LCase(rigt(Trim(selectfiles.FileName), 8)) <> ".key.txt" Then
 						GoTo oppathz
 					End If
 				End If

@@ -17,6 +17,7 @@ Partial Public Class Form5
         FileClose(Filenr)
         If erg <> "no folder" Then Return erg
 L0:
+        FileClose(Filenr)
         erg = Application.StartupPath
         ' Filenr is reused here as the position of the drive colon; with no colon in the startup
         ' path, as on a share path, the function exits and returns Nothing.
@@ -128,7 +129,7 @@ L0:
         If i = 1 Then
             FileOpen(9, kb, OpenMode.Input)
             pp = ""
-            pp = LineInput(9)
+            If Not EOF(9) Then pp = LineInput(9)
             ' Only the first line of the loaded file is used, and control characters are removed
             ' before it reaches Text1.
             steuerzeichenFiltern(pp)

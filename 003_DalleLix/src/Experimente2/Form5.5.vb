@@ -246,8 +246,8 @@ Partial Public Class Form5
         cmdEDS = 0
         If Anzzz < 2 Then GoTo raus2
 
-        ' From here any runtime error jumps to raus2, leaving the form open in interactive mode.
-        On Error GoTo raus2
+        ' From here any runtime error is shown at fehlerCmd and then ends the program at raus.
+        On Error GoTo fehlerCmd
         Dim ii As Integer
 
         ii = 0
@@ -449,6 +449,11 @@ raus:
         ii = 0
         End
 
+fehlerCmd:
+        FileClose(5)
+        MsgBox("Command line error: " & Err.Description, 16, "DalleLix")
+        GoTo raus
+
 ausfuehren:
 
         ' The first line of the key file becomes the text of Text1 before encoder or decoder runs;
@@ -461,8 +466,7 @@ ausfuehren:
         If ii = 2 And cmdSRC <> "" Then decoder() : End
 
 raus2:
-        ' Reached on normal interactive start or after a runtime error; both text boxes start with
-        ' Chr(0).
+        ' Reached on normal interactive start; both text boxes start with Chr(0).
         Textzwei.Text = Chr(0)
         Text1.Text = Chr(0)
 

@@ -70,8 +70,8 @@ Partial Public Class Form5
 L1:
         newfolder = shell.BrowseForFolder(Me.Handle.ToInt32, trans(146), 1)
         If newfolder Is Nothing = False Then
-            folder = newfolder.ParentFolder.ParseName(newfolder.Title)
-            If newfolder Is Nothing = False Then
+            folder = newfolder.ParentFolder?.ParseName(newfolder.Title)
+            If folder Is Nothing = False Then
                 strptit = folder.Path
                 getFolder = strptit
             End If

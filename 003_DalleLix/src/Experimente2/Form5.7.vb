@@ -152,7 +152,7 @@ fromendisx = InStr(Textzwei.Text, "))")
 If fromdecisx = 0 Or fromendisx = 0 Then
 GoTo 1981
 End If
-inDat = Mid(Trim(Textzwei.Text), fromdecisx, fromendisx - fromdecisx)
+inDat = Mid(Textzwei.Text, fromdecisx, fromendisx - fromdecisx)
 inData2 = inDat
 inDat = ""
 hh = trans(162)
@@ -210,7 +210,7 @@ End If
 inDat = LineInput(1)
 
 If InStr(Trim(inDat), "<DalleLix CultureInHtm6Hta6=") > 0 Then
-CultureInHtm6Hta6 = Val(Mid(inDat, InStr(Trim(inDat), "<DalleLix CultureInHtm6Hta6=") + 27, 3))
+CultureInHtm6Hta6 = Val(Mid(Trim(inDat), InStr(Trim(inDat), "<DalleLix CultureInHtm6Hta6=") + 28, 3))
 End If
 
 dezidat = InStr(Trim(inDat), "cha='hier insert!';cha=")
@@ -408,6 +408,7 @@ decpicdat1:
 On Error GoTo fehler3
 ende2:
 FileClose(1)
+If Dir(Application.StartupPath & "\dest.txt") <> "" Then Kill(Application.StartupPath & "\dest.txt")
 
 End Sub
 

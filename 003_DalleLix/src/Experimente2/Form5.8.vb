@@ -197,8 +197,9 @@ words_translated:
         ''' <summary>
         ''' Finds the entry written as "0" &amp; id &amp; "#", for example "0182#" for id 182. The
         ''' text starts five characters later, which fits three-digit ids, and ends at the next
-        ''' carriage return, or at the next line feed if there is no carriage return. Surrounding
-        ''' spaces are trimmed. A missing entry shows a message and returns a single space.
+        ''' carriage return, or at the next line feed if there is no carriage return, or else at the
+        ''' end of the file. Surrounding spaces are trimmed. A missing entry shows a message and
+        ''' returns a single space.
         ''' </summary>
         Public Function trans(ByVal id) As String
             Dim positionBeginn0 As Integer
@@ -208,6 +209,7 @@ words_translated:
             positionBeginn0 = InStr(translations_prg, "0" & id & "#")
             positionEnde0 = InStr(positionBeginn0 + 5, translations_prg, vbCr)
             If positionEnde0 = 0 Then positionEnde0 = InStr(positionBeginn0 + 5, translations_prg, vbLf)
+            If positionEnde0 = 0 Then positionEnde0 = Len(translations_prg) + 1
 
             If positionBeginn0 = 0 Then
                 MsgBox("Error in File 'translations prg.txt': Translation 0" & id & " is missing!")

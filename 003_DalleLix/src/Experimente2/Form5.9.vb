@@ -15,8 +15,8 @@ Partial Public Class Form5
         Dim Anz As Integer
         Dim i, j As Long
         Dim tString As String
-        ' Any runtime error jumps to the cleanup at the end, which closes files, hides the control
-        ' and drops any files that are left.
+        ' Any runtime error jumps to the cleanup at the end, which shows the error, closes files,
+        ' hides the control and drops any files that are left.
         On Error GoTo labelOnerror
         Reset() : FileClose()
         If checkLicense() = 0 Then
@@ -99,6 +99,7 @@ labelSchlaufenEnde:
         ' This goto is the loop. It repeats until every entry counted by anzahl has been handled.
         If anzahl > 0.0# Then GoTo LabelkeineDatei
 labelOnerror:
+        If Err.Number <> 0 Then MsgBox(AltDat & vbCr & Err.Description, MsgBoxStyle.Critical, "DalleLix")
         FileClose()
         AxBinEngine31vc71.Visible = False
     End Sub
