@@ -90,19 +90,20 @@ Public Class CommandLineTests
         Next
     End Sub
 
-    ' Job 29: a .shy given alone says so, and the next Decrypt takes it without a file dialog.
+    ' Job 29: a .shy given alone (quoted, as its path has a space) says so, and the next Decrypt
+    ' takes it without a file dialog.
     <Fact>
     Public Sub ShyAloneIsTakenByTheNextDecrypt()
         Dim install As New Install()
         ShyTests.MakeTree(install.Home)
         install.Run("CommandLineTests.MakeShy")
-        install.Run("CommandLineTests.DoubleClicked", Arg(install, "files.shy"))
+        install.Run("CommandLineTests.DoubleClicked", """" & Arg(install, "my files.shy") & """")
         Assert.Equal("contents of deep.bin", File.ReadAllText(Path.Combine(install.Home, "out", "deep.bin")))
     End Sub
 
     Public Shared Sub MakeShy()
         Driver.Accept()
-        ShyTests.EncryptInto(Driver.Loaded(), False, "files.shy")
+        ShyTests.EncryptInto(Driver.Loaded(), False, "my files.shy")
     End Sub
 
     Public Shared Sub DoubleClicked()

@@ -35,7 +35,7 @@ Public Class EncryptTests
     Public Shared Sub TypedText()
         Dim main = Driver.Loaded()
         EncryptToPage(main, "page.hta")
-        Assert.NotNull(Driver.WaitFor(Function() Driver.Text(main, "Textzwei").Contains("((((0700")))
+        Assert.True(Driver.WaitFor(Function() Driver.Text(main, "Textzwei").Contains("(((((0700")))
         Assert.DoesNotContain(Plain, Driver.Text(main, "Textzwei"))
     End Sub
 
@@ -68,7 +68,8 @@ Public Class EncryptTests
     Public Shared Sub DecryptBox()
         Dim main = Driver.Loaded()
         Dim font = Driver.Ui(main, Function() Driver.Control(main, "Textzwei").Font.Name)
-        Encrypt(main, Plain)
+        ' Pasted with spaces before it.
+        Driver.SetText(main, "Textzwei", "   " & Encrypt(main, Plain))
         Driver.Ui(main, Sub()
                             Driver.Control(main, "Textzwei").Font = New Drawing.Font(Drawing.FontFamily.GenericMonospace, 20)
                             CType(Driver.Control(main, "saveafterdecoding"), CheckBox).Checked = True
@@ -76,7 +77,7 @@ Public Class EncryptTests
         Driver.Click("entschl")
         Driver.ChooseFile(Driver.Home("plain.txt"))
         Assert.StartsWith(Driver.Trans(172), Driver.Answer("OK"))
-        Assert.NotNull(Driver.WaitFor(Function() Driver.Text(main, "Textzwei").Trim() = Plain))
+        Assert.True(Driver.WaitFor(Function() Driver.Text(main, "Textzwei").Trim() = Plain))
         Assert.Equal(font, Driver.Ui(main, Function() Driver.Control(main, "Textzwei").Font.Name))
     End Sub
 

@@ -98,8 +98,9 @@ Public Class KeyFieldTests
 
     Public Shared Sub Clipboard()
         Dim main = Driver.Loaded()
-        Driver.SetText(main, "Text1", New String("k"c, 20))
+        Driver.SetText(main, "Text1", "ключ" & New String("k"c, 16))
         Driver.WaitTitle(main, Driver.Trans(298) & " 12 " & Driver.Trans(301))
+        Assert.Equal("ключ" & New String("k"c, 16), Driver.Text(main, "Text1"))
         Driver.SetText(main, "Text1", New String("k"c, 40))
         Driver.WaitTitle(main, Driver.Trans(302) & " 240" & Driver.Trans(303))
 

@@ -19,6 +19,8 @@ Public Class LicenceTests
         Driver.Click(agreement, "Button1")
         Driver.WaitTitle(agreement, "Start the random generator")
         Assert.Equal("ok", File.ReadAllText(Driver.Home("Sample Vendor Ltd_Application_Data\z.txt").Replace("\", "/")).Trim())
+        ' Accepting writes the open command of DalleLix documents, the program's and the file's path quoted.
+        Assert.EndsWith("dallelix.exe"" ""%1""", CStr(Microsoft.Win32.Registry.ClassesRoot.OpenSubKey("DalleLix.Document\shell\open\command").GetValue("")))
         Driver.SetText(agreement, "TextBox1", "abc")
         Driver.Click(agreement, "Button1")
         Assert.Equal("Please enter 6 more characters.", Driver.Answer("OK"))

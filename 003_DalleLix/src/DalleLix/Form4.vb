@@ -37,6 +37,7 @@ Public Class Form4
             FileClose(Dfn)
         End If
 err_DateiRead:
+        If Dfn > 0 Then FileClose(Dfn)
     End Function
 
 
@@ -61,6 +62,7 @@ err_DateiRead:
             End While
         End If
 err_DateiRead2:     ' Sprung vom Err-Objekt
+        If Dfn > 0 Then FileClose(Dfn)
     End Function
 
 
@@ -278,7 +280,7 @@ readRegSessionsError3:
 
         Dim subkey As RegistryKey
         subkey = key.OpenSubKey("DalleLix.Document\shell\open\command", True)
-        subkey.SetValue("", Application.StartupPath & "\" & "dallelix.exe %1")
+        subkey.SetValue("", """" & Application.StartupPath & "\" & "dallelix.exe"" ""%1""")
         subkey.Close()
 
         subkey = key.OpenSubKey("DalleLix.Document", True)

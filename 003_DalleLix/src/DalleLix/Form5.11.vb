@@ -136,7 +136,7 @@ keinZielnamenAngegeben:
         If Len(Trim(pass)) > 1023 Then i3 = 1023
 
         If Len(outputfile) > 3 Then
-            If Mid(Trim(outputfile), Len(Trim(outputfile.ToLower)) - 3, 4) = ".shy" Then
+            If Mid(Trim(outputfile.ToLower), Len(Trim(outputfile.ToLower)) - 3, 4) = ".shy" Then
                 binEncII(Trim(file), Trim(outputfile))
                 GoTo ende
             End If
@@ -200,7 +200,7 @@ weiter:
         z = ""
         For i2 = 1 To Len(coding) ' Erste Key-Chiffrieren
             z = z & _
-            Mid(Str((InStr(alf, Mid(coding, i2, 1)) + 999)), 3, 3)
+            Mid(Str((Math.Max(InStr(alf, Mid(coding, i2, 1)), 1) + 999)), 3, 3)
         Next
         i4 = 0
         e = "700"
@@ -322,7 +322,7 @@ bloxliner:
         Me.Text = trans(213)
         If e = "700" Then
             Textzwei.Text = ""
-            Textzwei.Text = trans(214) & "((((0700" & kar & ")))))" & trans(215)
+            Textzwei.Text = trans(214) & "(((((0700" & kar & ")))))" & trans(215)
             Me.Text = enh & " " & trans(216)
         End If
 

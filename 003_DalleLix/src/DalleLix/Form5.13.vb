@@ -14,6 +14,7 @@ Partial Public Class Form5
         Dim strFolder, strFile, strPasspFolder As String
         Dim newFolderName As Long, strHold(50009) As String
         Dim feedback As Integer = 0
+        On Error GoTo listError
         Const cr As String = Chr(0) & Chr(13) & Chr(10)
         strHold(0) = quellShort
         Dim counter As Long, subFolder As Integer
@@ -54,6 +55,10 @@ Partial Public Class Form5
         Print(1, "eNd*oF*fIlE" & cr)
         FileClose(1)
         Return feedback
+listError:
+        FileClose(1, 2)
+        MsgBox(Err.Description, MsgBoxStyle.Critical, "DalleLix")
+        Return -1
     End Function
 
     Private Sub setAttributes(ByVal destiShort)
@@ -73,23 +78,26 @@ Partial Public Class Form5
                 File.SetCreationTime(quellShort, timeToCre)
                 File.SetLastAccessTime(quellShort, timeOfLAc)
                 File.SetLastWriteTime(quellShort, timeOfLMo)
-                If InStr(LCase(quellAttribut), "compressed") > 0 Then File.SetAttributes(quellShort, FileAttributes.Compressed)
-                If InStr(LCase(quellAttribut), "device") > 0 Then File.SetAttributes(quellShort, FileAttributes.Device)
-                If InStr(LCase(quellAttribut), "directory") > 0 Then File.SetAttributes(quellShort, FileAttributes.Directory)
-                If InStr(LCase(quellAttribut), "encrypted") > 0 Then File.SetAttributes(quellShort, FileAttributes.Encrypted)
-                If InStr(LCase(quellAttribut), "normal") > 0 Then File.SetAttributes(quellShort, FileAttributes.Normal)
-                If InStr(LCase(quellAttribut), "content") > 0 Then File.SetAttributes(quellShort, FileAttributes.NotContentIndexed)
-                If InStr(LCase(quellAttribut), "offline") > 0 Then File.SetAttributes(quellShort, FileAttributes.Offline)
-                If InStr(LCase(quellAttribut), "reparsepoint") > 0 Then File.SetAttributes(quellShort, FileAttributes.ReparsePoint)
-                If InStr(LCase(quellAttribut), "sparsefile") > 0 Then File.SetAttributes(quellShort, FileAttributes.SparseFile)
-                If InStr(LCase(quellAttribut), "temporary") > 0 Then File.SetAttributes(quellShort, FileAttributes.Temporary)
-                If InStr(LCase(quellAttribut), "system") > 0 Then File.SetAttributes(quellShort, FileAttributes.System)
-                If InStr(LCase(quellAttribut), "hidden") > 0 Then File.SetAttributes(quellShort, FileAttributes.Hidden)
-                If InStr(LCase(quellAttribut), "archive") > 0 Then File.SetAttributes(quellShort, FileAttributes.Archive)
-                If InStr(LCase(quellAttribut), "readonly") > 0 Then File.SetAttributes(quellShort, FileAttributes.ReadOnly)
+                Dim attribute As FileAttributes = 0
+                If InStr(LCase(quellAttribut), "compressed") > 0 Then attribute = attribute Or FileAttributes.Compressed
+                If InStr(LCase(quellAttribut), "device") > 0 Then attribute = attribute Or FileAttributes.Device
+                If InStr(LCase(quellAttribut), "directory") > 0 Then attribute = attribute Or FileAttributes.Directory
+                If InStr(LCase(quellAttribut), "encrypted") > 0 Then attribute = attribute Or FileAttributes.Encrypted
+                If InStr(LCase(quellAttribut), "normal") > 0 Then attribute = attribute Or FileAttributes.Normal
+                If InStr(LCase(quellAttribut), "content") > 0 Then attribute = attribute Or FileAttributes.NotContentIndexed
+                If InStr(LCase(quellAttribut), "offline") > 0 Then attribute = attribute Or FileAttributes.Offline
+                If InStr(LCase(quellAttribut), "reparsepoint") > 0 Then attribute = attribute Or FileAttributes.ReparsePoint
+                If InStr(LCase(quellAttribut), "sparsefile") > 0 Then attribute = attribute Or FileAttributes.SparseFile
+                If InStr(LCase(quellAttribut), "temporary") > 0 Then attribute = attribute Or FileAttributes.Temporary
+                If InStr(LCase(quellAttribut), "system") > 0 Then attribute = attribute Or FileAttributes.System
+                If InStr(LCase(quellAttribut), "hidden") > 0 Then attribute = attribute Or FileAttributes.Hidden
+                If InStr(LCase(quellAttribut), "archive") > 0 Then attribute = attribute Or FileAttributes.Archive
+                If InStr(LCase(quellAttribut), "readonly") > 0 Then attribute = attribute Or FileAttributes.ReadOnly
+                File.SetAttributes(quellShort, attribute)
             End If
         Loop
 exit_here:
+        FileClose(1)
     End Sub
 
     Private Function isInsideFolder(ByVal baseFolder As String, ByVal target As String) As Boolean
@@ -194,7 +202,7 @@ errorVorlag:
         passwdHold = ""
         Dim loop1 As Integer
         For loop1 = 1 To Len(quelle)
-            passwdHold = passwdHold + Mid(Str(InStr(byt2Char, Mid(quelle, loop1, 1)) + 999), 3, 3)
+            passwdHold = passwdHold + Mid(Str(Math.Max(InStr(byt2Char, Mid(quelle, loop1, 1)), 1) + 999), 3, 3)
         Next
         FileOpen(9, Application.UserAppDataPath & "\SF-v618-p_a_s_s_p_h_r_a_s_e.txt", OpenMode.Output)
         Print(9, Trim(passwdHold))

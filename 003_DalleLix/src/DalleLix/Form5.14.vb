@@ -27,12 +27,13 @@ Partial Public Class Form5
             Exit While
         End If
 
+        ' Parent folder of the chosen folder, for example "C:\Data\Docs" gives "C:\Data".
+        myDir = Mid$(ordner, 1, InStrRev(ordner, "\") - 1)
+
         If writeAccess(myDir, False, False) = False Then
             Continue While
         End If
 
-        ' Parent folder of the chosen folder, for example "C:\Data\Docs" gives "C:\Data".
-        myDir = Mid$(ordner, 1, InStrRev(ordner, "\") - 1)
         ffOrdner = wFolderFileEnc(ordner)
 
         If ffOrdner <> 0 Then

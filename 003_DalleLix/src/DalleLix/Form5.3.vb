@@ -83,11 +83,11 @@ Neu:
             .CheckFileExists = True
             .FilterIndex = 1
             .DefaultExt = endung
-            .Filter = ("(*" + endung + ")|" + endung)
+            .Filter = ("(*" + endung + ")|*" + endung)
 
             If endung <> "" Then
                 If InStr(endung, ".") > 0 Then
-                    .DefaultExt = Mid(InStr(endung, ".") + 1, Len(endung) - InStr(endung, "."))
+                    .DefaultExt = Mid(endung, InStr(endung, ".") + 1, Len(endung) - InStr(endung, "."))
 
                 End If
 
@@ -216,12 +216,11 @@ Neu2:
                 End If
                 .DefaultExt = endung
 
-                .Filter = ("(*" + endung + ")|" + endung)
+                .Filter = ("(*" + endung + ")|*" + endung)
 
                 .Title = valueid + headline
 
 
-                ' Only this rule puts "*" before endung in the filter pattern.
                 If dirdatei = "h.txt" And aktion = 4 Then
                     .Filter = ("(*" + endung + ")|*" + endung)
                     If endung = ".html" Then .FilterIndex = 1
@@ -274,7 +273,7 @@ Neu2:
                 extension = Mid(Trim(SaveFileDialog1.FileName), ext_, Len(Trim(SaveFileDialog1.FileName)) - ext_ + 1).ToLower
 
 
-                If dirdatei.toLower = "t.txt" And aktion = 2 And Trim(endung).ToLower = ".txt" And Trim(endung).ToLower = ".text" Then
+                If dirdatei.toLower = "t.txt" And aktion = 2 And (Trim(endung).ToLower = ".txt" Or Trim(endung).ToLower = ".text") Then
                     If extension.ToLower <> ".txt" And extension.ToLower <> ".html" Then
                         GoTo Neu2
                     End If

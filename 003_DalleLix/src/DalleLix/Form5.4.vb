@@ -115,6 +115,7 @@ skip:
 only1:
 machwas:
 useplan2:
+        FileClose(z)
         On Error GoTo skip
         pfad = MKmyDocuments()
         Return pfad
@@ -255,11 +256,11 @@ loadnow:
         If Len(was) = 0 Then Exit Sub
 
         For ds As Integer = 1 To Len(was)
-            gl = Asc(Mid(was, ds, 1))
+            gl = AscW(Mid(was, ds, 1))
             ' Setting Text1.Text below raises this event again. The second pass finds no CR or LF
             ' to strip, so it stops.
             If gl <> 10 And gl <> 13 Then
-                neu = neu + Chr(gl)
+                neu = neu + ChrW(gl)
             End If
         Next
         was = neu
@@ -307,7 +308,7 @@ loadnow:
         If HTM = 1 And algo = "700" Then pfad = Application.StartupPath & "\html\htm5.htb"
         If HTM = 0 And algo = "622" Then pfad = Application.StartupPath & "\html\hta6.htb"
         If HTM = 1 And algo = "622" Then pfad = Application.StartupPath & "\html\htm6.htb"
-        stream = New System.IO.FileStream(pfad, IO.FileMode.Open)
+        stream = New System.IO.FileStream(pfad, IO.FileMode.Open, IO.FileAccess.Read)
         ' True lets a byte order mark override the default code page.
         reader = New System.IO.StreamReader(stream, System.Text.Encoding.Default, True)
         HTMvorlage = reader.ReadToEnd.ToString

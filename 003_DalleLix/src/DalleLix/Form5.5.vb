@@ -19,8 +19,7 @@ Partial Public Class Form5
             Exit Sub
         End If
 
-        ' Any runtime error jumps to Label4 and returns without ending the program, leaving the
-        ' fields as far as they were set.
+        ' Any runtime error jumps to Label4, which says so and ends the program.
         On Error GoTo Label4
 
         x = 0
@@ -48,9 +47,9 @@ Partial Public Class Form5
                 GoTo label0
             End If
 
-            ' Takes the text from two characters after ".exe" up to the end of ".shy". Example:
-            ' the text "C:\P\shy.exe" D:\x.shy gives D:\x.shy.
-            cmdSRC = Trim(Mid(Trim(CmdLine), a + 5, b - a - 1))
+            ' Takes the text from two characters after ".exe" up to the end of ".shy", without
+            ' quotes. Example: the text "C:\P\shy.exe" "D:\x.shy" gives D:\x.shy.
+            cmdSRC = Replace(Trim(Mid(Trim(CmdLine), a + 5, b - a - 1)), """", "")
             ' Value 20 marks the double-click case. This path returns instead of ending the
             ' program.
             cmdEDS = 20
@@ -245,6 +244,7 @@ danach:
             End
         End If
 Label4:
+        If Err.Number <> 0 Then MsgBox("Command line error: " & Err.Description, vbCritical, "DalleLix") : Resume rapsaKablam
     End Sub
 
 End Class

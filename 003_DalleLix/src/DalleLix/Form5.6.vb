@@ -40,7 +40,7 @@ Partial Public Class Form5
                 GoTo notDoubleClick
             End If
 
-            cmdSRC = Trim(Mid(Trim(orgStr), org + 5, startPos - org - 1))
+            cmdSRC = Replace(Trim(Mid(Trim(orgStr), org + 5, startPos - org - 1)), """", "")
             cmdEDS = 20
 
             MsgBox("You double-clicked the file " & cmdSRC & " to be decoded." _
@@ -309,6 +309,7 @@ CommandLineOK:
         End If
 
 cmdError:
+        If Err.Number <> 0 Then MsgBox("Command line error: " & Err.Description, vbCritical, "DalleLix") : Resume endofcmd
     End Sub
 
 
@@ -374,7 +375,7 @@ cmdError:
         If SF Is Nothing Then
         Else
             BF = SF.ParentFolder.ParseName(SF.Title)
-            If SF Is Nothing Then
+            If BF Is Nothing Then
             Else
                 getFolder = BF.Path
             End If

@@ -179,6 +179,7 @@ Fehleraufgetreten:
             FileClose(free2)
         End If
 Fehleraufgetreten:
+        If free2 > 0 Then FileClose(free2)
     End Function
 
     Public Function DateiRead2(ByVal name) As String

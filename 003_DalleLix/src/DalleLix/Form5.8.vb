@@ -101,7 +101,7 @@ Partial Public Class Form5
             filechar = InStr(Textzwei.Text, "))")
             If i = 0 Or filechar = 0 Then GoTo fehler0
 
-            srctxt = Mid(Trim(Textzwei.Text), i, CInt(filechar - i))
+            srctxt = Mid(Textzwei.Text, i, CInt(filechar - i))
             ausgabe2 = srctxt
             srctxt = ""
             holeerst = trans(162)
@@ -138,9 +138,9 @@ Lesen:  If EOF(1) Then Beep() : Me.Text = trans(167) : GoTo fehler8
             If EOF(1) Then Beep() : Me.Text = trans(167) : FileClose(1) : GoTo fehler8
             srctxt = LineInput(1)
             If InStr(Trim(srctxt), "<DalleLix CultureInHtm6Hta6=") > 0 Then
-                ' The marker text is 27 characters long, so the three characters after it are the
+                ' The marker text is 28 characters long, so the three characters after it are the
                 ' value passed to the engine.
-                CultureInHtm6Hta6 = Val(Mid(srctxt, InStr(Trim(srctxt), "<DalleLix CultureInHtm6Hta6=") + 27, 3))
+                CultureInHtm6Hta6 = Val(Mid(Trim(srctxt), InStr(Trim(srctxt), "<DalleLix CultureInHtm6Hta6=") + 28, 3))
             End If
             i = InStr(Trim(srctxt), "cha='hier insert!';cha=")
 
@@ -201,11 +201,11 @@ fehler2:
 
         srctxt = ""
         For i22 = 1 To maxZeichen2
-            ' Each passphrase character becomes three digits: its 1-based position in alfabet plus
-            ' 999, through Str (leading space), keeping characters 3 to 5. Position 34 gives 1033,
-            ' " 1033", "033".
+            ' Each passphrase character becomes three digits: its 1-based position in alfabet (1 for
+            ' a character alfabet lacks) plus 999, through Str (leading space), keeping characters
+            ' 3 to 5. Position 34 gives 1033, " 1033", "033".
             srctxt = srctxt & _
-            Mid(Str(InStr(alfabet, Mid(Text1.Text, i22, 1)) + 999), 3, 3)
+            Mid(Str(Math.Max(InStr(alfabet, Mid(Text1.Text, i22, 1)), 1) + 999), 3, 3)
         Next
         ' The method code goes after the digit string, so the engine gets the key digits and the
         ' method in one line of dest.txt.

@@ -128,7 +128,7 @@ Partial Public Class Form5
 
     Private Sub translate_html_templates(ByVal neutraleVorlage, ByVal html_template)
 
-        Dim f As New FileStream(CStr(System.Windows.Forms.Application.StartupPath + "\html\" + neutraleVorlage), FileMode.Open)
+        Dim f As New FileStream(CStr(System.Windows.Forms.Application.StartupPath + "\html\" + neutraleVorlage), FileMode.Open, FileAccess.Read)
         Dim r As New BinaryReader(f)
         Dim flänge As Double = r.BaseStream.Length
         Dim dateiinhalt As String
@@ -277,12 +277,13 @@ machWeiter:
 
         If Trim(lastdk.ToLower) <> "none" And Dir(lastdk) <> "" Then
             ladeKey(lastdk)
-            Me.Text = "Key loaded:" & lastdk
+            If Text1.Text <> "" Then Me.Text = "Key loaded:" & lastdk
         End If
 
         Exit Sub
 
 loadDefaultKey_Error:
+        FileClose(a)
 
     End Sub
     Private Sub saveDefaultKey(ByVal pfad As String)
