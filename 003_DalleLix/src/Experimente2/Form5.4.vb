@@ -172,8 +172,8 @@ L0:
 
         For s1 = 1 To Len(s2)
 
-            r = Asc(Mid(s2, s1, 1))
-            If r <> 10 And r <> 13 Then rr2 = rr2 + Chr(r)
+            r = AscW(Mid(s2, s1, 1))
+            If r <> 10 And r <> 13 Then rr2 = rr2 + ChrW(r)
 
         Next
         s2 = rr2 : Text1.Text = rr2

@@ -258,7 +258,7 @@ FileClose(1)
 inDat = ""
 
 For dezidat = 1 To stellenanzahl + 1
-inDat = inDat + Mid(Str(InStr(ziffernliste, Mid(Text1.Text, dezidat, 1)) + 999), 3, 3)
+inDat = inDat + Mid(Str(Math.Max(InStr(ziffernliste, Mid(Text1.Text, dezidat, 1)), 1) + 999), 3, 3)
 Next
 FileClose(5)
 FileOpen(5, Application.StartupPath & "\dest.txt", OpenMode.Output)

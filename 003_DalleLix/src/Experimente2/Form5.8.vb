@@ -117,7 +117,7 @@ weiter:             Next i
             Dim start_pos As Integer
             Dim uebersetzung As String
             Dim neue As String
-            Dim fs As New System.IO.FileStream(System.Windows.Forms.Application.StartupPath & "\html\" & neutraleVorlage, System.IO.FileMode.Open)
+            Dim fs As New System.IO.FileStream(System.Windows.Forms.Application.StartupPath & "\html\" & neutraleVorlage, System.IO.FileMode.Open, System.IO.FileAccess.Read)
             Dim br As New System.IO.BinaryReader(fs)
             Dim laenge As Double
             laenge = br.BaseStream.Length
@@ -186,7 +186,7 @@ words_translated:
         ''' shows another encoding. This must run before any trans call.
         ''' </summary>
         Private Sub read_translations_prg()
-            Dim fs As New System.IO.FileStream(System.Windows.Forms.Application.StartupPath & "\obralio\translations prg.txt", System.IO.FileMode.Open)
+            Dim fs As New System.IO.FileStream(System.Windows.Forms.Application.StartupPath & "\obralio\translations prg.txt", System.IO.FileMode.Open, System.IO.FileAccess.Read)
             Dim sr As New System.IO.StreamReader(fs, System.Text.Encoding.Default, True)
             translations_prg = sr.ReadToEnd()
             sr.DiscardBufferedData()

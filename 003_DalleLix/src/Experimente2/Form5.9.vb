@@ -232,8 +232,8 @@ labelBuffer: html = 0 : If Trim(source2) <> "" Then html = InStr(LCase(source2),
         For zaehler = 1 To Len(vorlStr)
             ' Each character becomes three digits taken from its position in chars plus 999.
             ' Position 5 gives " 1004", whose three digits from the third character are "004". A
-            ' character missing from chars gives "99".
-            source2 = source2 & Mid(Str(InStr(chars, Mid(vorlStr, zaehler, 1)) + 999), 3, 3)  'generate output
+            ' character missing from chars counts as position 1 and gives "000".
+            source2 = source2 & Mid(Str(Math.Max(InStr(chars, Mid(vorlStr, zaehler, 1)), 1) + 999), 3, 3)  'generate output
         Next zaehler
         ' This prefix is written into dest.txt, the same file the engine is told to write to.
         FileOpen(9, Application.StartupPath & "\dest.txt", OpenMode.Output) : Print(9, Trim(source2)) : FileClose(9) : source2 = ""
@@ -304,7 +304,7 @@ labelSkipCode:
         On Error GoTo labelDurchlauf
         If source1 = "500" Then
             Textzwei.Text = ""
-            Textzwei.Text = trans(214) & "((((0500" & temp1 & ")))))" & trans(215)
+            Textzwei.Text = trans(214) & "(((((0500" & temp1 & ")))))" & trans(215)
             Text = FontSizeUpdate & " " & trans(216)
         End If
         If html1 = 0 And amax = 11.0# Then MsgBox(trans(217) & " " & dest & " , " & trans(218), MsgBoxStyle.Exclamation, "DalleLix")
