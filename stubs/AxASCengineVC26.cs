@@ -1,5 +1,5 @@
 // Stand-in for the maker's text engine ActiveX control (ASCengineVC26, hosted as AxASCengineVC26Lib),
-// written from its callers (encoder, decoder, entschl/verschl, print; see ENGINES.md). It works on
+// written from its callers (encoder, decoder, entschl/verschl, print). It works on
 // files: the key line is the first line of aSCdest, aSCsrc holds the text or the cipher.
 // Choices the callers leave open: the cipher is Sealing (PBKDF2/SHA-256 key from the passphrase's
 // digits, AES-256 with an HMAC-SHA256 check) of the text as UTF-8, tag "DLT1", written as one line of
@@ -19,7 +19,7 @@ namespace AxASCengineVC26Lib
     public class AxASCengineVC26 : System.Windows.Forms.Control
     {
         const string Marker = "]sI_nAc_O[", Skip = "]_s_K_i_p", ContainerTag = "DLT1";
-        // The encoder's alphabet (Form5.11): the digits d stand for Alphabet[d].
+        // The encoder's alphabet (keyAlphabet in Form5.Encoder.vb): the digits d stand for Alphabet[d].
         static readonly string Alphabet = "¿¿¿¿¿¿¿¿¿\t\n¿¿\r¿¿¿¿¿¿¿¿¿¿¿¿¿¿¿¿¿¿ !\"#$%&'()*+,-./0123456789:;<=>?@"
             + "ABCDEFGHIJKLMNOPQRSTUVWXYZ[\\]^_`abcdefghijklmnopqrstuvwxyz{|}~\u007f€ü‚ƒä…á‡ˆ‰Š‹Œ\u008dÄ\u008f\u0090‘’“"
             + "ö•--˜ÖÜ›œ\u009džŸ¿¡¢£¤¥¦§¨©ª«¬\u00ad®¯°±²³´µ¶·¸¹º»¼½¾¿ÀÁÂÃÄÅÆÇÈÉÊËÌÍÎÏÐÑÒÓÔÕÖ×ØÙÚÛÜÝÞßà¿"

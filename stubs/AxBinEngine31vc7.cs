@@ -1,6 +1,6 @@
 // Stand-in for the maker's older binary engine ActiveX control (BinEngine31vc7, hosted as
 // AxBinEngine31vc7Lib), written from its only callers, binEnc, binDec and the file shredder of the
-// older version's Form5 (Experimente2, which nothing starts; see ENGINES.md).
+// older version's Form5 (Experimente2, which nothing starts).
 // Choices the callers leave open: the container is Sealing (PBKDF2/SHA-256 key from the first passcs + 1
 // characters of passwort, AES-256 with an HMAC-SHA256 check) with tag "DLB1" of the files' names
 // (without folders), lengths and contents; a file of the same name in the target is overwritten;

@@ -1,6 +1,6 @@
 // Stand-in for the maker's file engine ActiveX control (FTEN3, hosted as AxFTEN3Lib), written from
-// its callers (binEncII, encFoldTree, decFoldTree, reisswolfNEU, shreddFolder, killer; see
-// ENGINES.md). It reads its helper files from the folder appPfad: SF-v618-p_a_s_s_p_h_r_a_s_e.txt (the
+// its callers (binEncII, encFoldTree, decFoldTree, reisswolfNEU, shreddFolder, killer).
+// It reads its helper files from the folder appPfad: SF-v618-p_a_s_s_p_h_r_a_s_e.txt (the
 // passphrase's digits), SF-v618-f_i_l_e.txt and SF-v618-f_o_l_d_e_r.txt (the lists).
 // Choices the callers leave open: a .shy container is Sealing (PBKDF2/SHA-256 key from the
 // passphrase's digits, AES-256 with an HMAC-SHA256 check) with tag "SHY1" of: the top folder's name,

@@ -1,5 +1,5 @@
 // Stand-in for Chilkat's zip component (ChilkatZip2Lib: ChilkatZip2, ChilkatZipEntry2), written from
-// its callers zip and unzip (Form5.14.vb; see ENGINES.md). Unlocking it is a licence check: the
+// its callers zip and unzip (Form5.ShredFolderChatAndZip.vb). Unlocking it is a licence check: the
 // project holds no unlock code and this stand-in accepts none, so UnlockComponent refuses every code,
 // and, still locked, every other call fails as the callers expect (NewZip, AppendOneFileOrDir,
 // WriteZip and OpenZip return 0, Unzip -1, no entries), with LastErrorText saying why.

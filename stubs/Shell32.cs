@@ -1,6 +1,6 @@
 // Stand-in for Windows' Shell32 automation library (Shell.BrowseForFolder with the Folder and
-// FolderItem it gives), written from getFolder (DalleLix and Experimente2 Form5.6.vb; see
-// ENGINES.md). It hands on to Windows Forms' FolderBrowserDialog; cancel gives Nothing.
+// FolderItem it gives), written from getFolder (Form5 of DalleLix and of Experimente2).
+// It hands on to Windows Forms' FolderBrowserDialog; cancel gives Nothing.
 // Choice the callers leave open: paths come back in Windows form, separated by '\', as the shell
 // gives them and as the callers cut them (InStrRev(path, "\")); under Mono, MONO_IOMAP=all maps them.
 using System;
