@@ -354,7 +354,7 @@ fehler9:
     End Sub
 
 
-    Private Sub Image4_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles activateButton.Click
+    Private Sub activateButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles activateButton.Click
         ' Write access to the program folder is used as the test for administrator rights.
         If Not writeAccess(Application.StartupPath, False, True) Then
             MsgBox("Please switch to a Windows user account with administrative rights to activate DalleLix." _

@@ -245,7 +245,7 @@ loadnow:
         i = 1
         Me.Text = trans(126)
     End Function
-    Private Sub TextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Text1.TextChanged
+    Private Sub Text1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Text1.TextChanged
         Dim gl As Integer
         Dim was
         Dim neu

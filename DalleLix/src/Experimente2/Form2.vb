@@ -18,7 +18,7 @@ Public Class Form2
     ''' <summary>
     ''' Keeps Text1 a fixed margin inside the window: a 500 by 400 form gives a 474 by 320 text box.
     ''' </summary>
-    Private Sub Form5_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub Form2_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Dim w2 As Integer = Me.Width
         Dim h2 As Integer = Me.Height
         'Größe textbox

@@ -158,7 +158,7 @@ L0:
         End Using
         Return CInt(wert Mod CUInt(anzahl))
     End Function
-    Private Sub TextBox1_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Text1.TextChanged
+    Private Sub Text1_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Text1.TextChanged
         Dim r, ln, rr2
         Dim s2 As Object
         Dim s1 As Integer
