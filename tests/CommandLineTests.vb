@@ -1,4 +1,4 @@
-' Jobs 28 and 29: encode, decode and shred from the command line, without the window, and a .shy
+' Encode, decode and shred from the command line, without the window, and a .shy
 ' given alone. The agreement is accepted at a first start, as a user does.
 Public Class CommandLineTests
     ' A path under the install's home in the backslash form a Windows command line has (doubled:
@@ -90,7 +90,7 @@ Public Class CommandLineTests
         Next
     End Sub
 
-    ' Job 29: a .shy given alone (quoted, as its path has a space) says so, and the next Decrypt
+    ' A .shy given alone (quoted, as its path has a space) says so, and the next Decrypt
     ' takes it without a file dialog.
     <Fact>
     Public Sub ShyAloneIsTakenByTheNextDecrypt()

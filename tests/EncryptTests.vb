@@ -1,4 +1,4 @@
-' Jobs 10, 11, 14, 15 and 17: text encrypted into the box or a page and decrypted again, through
+' Text encrypted into the box or a page and decrypted again, through
 ' Form5's Encrypt and Decrypt buttons and the dialogs they open.
 Public Class EncryptTests
     Public Const Key As String = "a key of more than thirty-two characters, for the tests"
@@ -113,7 +113,7 @@ Public Class EncryptTests
         Assert.NotNull(Driver.WaitFor(Function() Driver.Text(main, "Textzwei").Trim() = Plain))
     End Sub
 
-    ' Job 17: the zip stand-in refuses every unlock code, so saving ends in the zip error and
+    ' The zip stand-in refuses every unlock code, so saving ends in the zip error and
     ' opening a .zip in the unlock message.
     <Fact>
     Public Sub ZipPagesEndInTheLockedComponentsMessages()

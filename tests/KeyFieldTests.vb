@@ -1,4 +1,4 @@
-' Jobs 5 to 9: the key field (Text1) and the text box (Textzwei) through their buttons.
+' The key field (Text1) and the text box (Textzwei) through their buttons.
 Public Class KeyFieldTests
     <Fact>
     Public Sub GenerateKeyOffersToSaveIt()
@@ -88,7 +88,7 @@ Public Class KeyFieldTests
         Assert.Equal(key, Driver.Text(main, "Text1"))
     End Sub
 
-    ' Jobs 8 and 9: typing shows what is missing or the strength; the clipboard buttons of both
+    ' Typing shows what is missing or the strength; the clipboard buttons of both
     ' fields, control characters dropped on the way into the key field; clearing.
     <Fact>
     Public Sub ClipboardButtonsAndKeyTitle()

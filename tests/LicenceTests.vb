@@ -1,4 +1,4 @@
-' Jobs 2 to 4: the licence agreement, the trial over starts and the activation dialog, as Form5's
+' The licence agreement, the trial over starts and the activation dialog, as Form5's
 ' start and its buttons open them.
 Public Class LicenceTests
     <Fact>
@@ -43,7 +43,7 @@ Public Class LicenceTests
         Throw New Exception("the program did not end")
     End Sub
 
-    ' Job 4 from its button, on the second start (the first start's agreement marks the dialog shown).
+    ' The activation dialog from its button, on the second start (the first start's agreement marks the dialog shown).
     <Fact>
     Public Sub ActivationDialogRefusesAWrongKey()
         Dim install As New Install()
@@ -74,7 +74,7 @@ Public Class LicenceTests
         Assert.True((DateTime.Now - refused).TotalSeconds >= 7.5, "no countdown")
     End Sub
 
-    ' Job 3: ten starts of one install; the count goes down once a start, the 10th start is the
+    ' Ten starts of one install; the count goes down once a start, the 10th start is the
     ' last: the activation dialog opens and encrypt, shredder and chat only ask for a licence.
     <Fact>
     Public Sub TrialRunsOutOnTheTenthStart()

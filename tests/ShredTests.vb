@@ -1,4 +1,4 @@
-' Job 18: the shredder overwrites and deletes chosen files ("No") or a chosen folder ("Yes").
+' The shredder overwrites and deletes chosen files ("No") or a chosen folder ("Yes").
 Public Class ShredTests
     <Fact>
     Public Sub ChosenFileAndFolderAreShredded()

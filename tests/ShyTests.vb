@@ -1,4 +1,4 @@
-' Jobs 12, 13 and 16: files and folder trees encrypted into a .shy container and decrypted back into
+' Files and folder trees encrypted into a .shy container and decrypted back into
 ' a chosen folder with their times, through Form5's Encrypt and Decrypt buttons.
 Public Class ShyTests
     Public Shared ReadOnly Written As New DateTime(2001, 2, 3, 4, 5, 6)

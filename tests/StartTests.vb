@@ -1,4 +1,4 @@
-' Job 1 (start) and job 2 (licence agreement), through Form5.Main as the program starts.
+' The start and the licence agreement, through Form5.Main as the program starts.
 Public Class StartTests
     <Fact>
     Public Sub FirstStartOpensMainWindowAndAgreement()

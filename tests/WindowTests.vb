@@ -1,4 +1,4 @@
-' Jobs 19 to 27: chat, font, print, about, manual, Did you know, the save-after check boxes, the
+' Chat, font, print, about, manual, Did you know, the save-after check boxes, the
 ' window's layout and leaving, through Form5's buttons and the windows they open.
 Public Class WindowTests
     <Fact>
@@ -61,7 +61,7 @@ Public Class WindowTests
                         End Sub)
     End Sub
 
-    ' Job 21: the box's text through the print dialog to the default printer (CUPS "PDF").
+    ' The box's text through the print dialog to the default printer (CUPS "PDF").
     <Fact>
     Public Sub PrintsTheBox()
         Dim install As New Install()
@@ -90,7 +90,7 @@ Public Class WindowTests
         Driver.WaitTitle(main, Driver.Trans(236), 60)
     End Sub
 
-    ' Jobs 22 and 23: about and the manual open once a session; the manual's flags switch its language.
+    ' About and the manual open once a session; the manual's flags switch its language.
     <Fact>
     Public Sub AboutAndManualOncePerSession()
         Dim install As New Install()
@@ -122,7 +122,7 @@ Public Class WindowTests
         Assert.Equal(1, Driver.Forms().Count(Function(f) TypeOf f Is Experimente2.Form2))
     End Sub
 
-    ' Job 24: after the agreement, the next start shows "Did you know" while tooltip.txt says False;
+    ' After the agreement, the next start shows "Did you know" while tooltip.txt says False;
     ' its check box writes tooltip.txt, and then it stays away.
     <Fact>
     Public Sub DidYouKnowAtStartUntilTicked()
@@ -145,7 +145,7 @@ Public Class WindowTests
         Assert.Null(Driver.Dialog("DalleLix.hilfe", 3))
     End Sub
 
-    ' Job 25: both "save after" boxes are kept in check.txt and come back at the next start.
+    ' Both "save after" boxes are kept in check.txt and come back at the next start.
     <Fact>
     Public Sub SaveAfterBoxesKeptOverARestart()
         Dim install As New Install()
@@ -167,7 +167,7 @@ Public Class WindowTests
         Assert.True(Driver.WaitFor(Function() Driver.Ui(main, Function() CType(Driver.Control(main, "saveafterenc"), CheckBox).Checked AndAlso CType(Driver.Control(main, "saveafterdecoding"), CheckBox).Checked), 10))
     End Sub
 
-    ' Job 26: resizing lays the controls out.
+    ' Resizing lays the controls out.
     <Fact>
     Public Sub ResizingLaysOutTheControls()
         Dim install As New Install()
@@ -188,7 +188,7 @@ Public Class WindowTests
             Driver.Control(main, "GroupBox3").Top = h - If(b > 985, 212, 132)
     End Function
 
-    ' Job 27: leaving asks to wipe the clipboard, overwrites both fields and resets the markers.
+    ' Leaving asks to wipe the clipboard, overwrites both fields and resets the markers.
     <Fact>
     Public Sub LeavingWipesAndResets()
         Dim install As New Install()
